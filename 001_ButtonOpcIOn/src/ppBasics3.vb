@@ -1,0 +1,241 @@
+Imports OPCAutomation
+Friend Class ppBasics3
+    Inherits System.Windows.Forms.Form
+
+    Dim dlgSelectColor2 As ConnectDlg
+    Dim dlgSelectItem3 As AddItem3
+
+    Dim AnOPCServerBrowser As OPCBrowser
+    Dim Server As OPCServer
+    Dim flgFilledFromBrowser As Boolean
+
+    Friend m_StateSelector As OPCButtonIOn
+
+    Private Sub StatesProps_Activated(ByVal sender As Object, _
+                  ByVal e As System.EventArgs) Handles Me.Activated
+
+    End Sub
+
+    ''' <summary>
+    ''' m_StateSelector must be assigned before the form loads. Otherwise these reads throw a
+    ''' NullReferenceException.
+    ''' </summary>
+    Private Sub StatesProps_Load(ByVal sender As Object, _
+                  ByVal e As System.EventArgs) Handles MyBase.Load
+        Dim i As Short
+        dlgSelectColor2 = New ConnectDlg
+        dlgSelectItem3 = New AddItem3
+        ' following code executed when the form is loaded 
+        tbOPCServer.Text = m_StateSelector.OPCServer
+        txtOutValuePressed.Text = m_StateSelector.OutValuePressed
+        txtOutValueReleased.Text = m_StateSelector.OutValueReleased
+
+
+    End Sub
+
+    Private Sub SaveProps()
+    End Sub
+
+    Private Sub BrowseServers_Click(ByVal sender As System.Object, _
+                   ByVal e As System.EventArgs) Handles BrowseServers.Click
+        dlgSelectColor2.ShowDialog()
+        ' The text box is overwritten after the dialog closes, whatever button closed it.
+        tbOPCServer.Text = dlgSelectColor2.fServerName
+    End Sub
+
+    Private Sub cmbOPCag_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbOPCag.DropDown
+        If (flgFilledFromBrowser = False) Then
+            Call FillTagsFromServerBrowser()
+        End If
+    End Sub
+#Region "Tags from server"
+    Private Sub FillTagsFromServerBrowser()
+        Server = New OPCServer
+        ' This connects to whatever is in the text box now, not the saved
+        ' m_StateSelector.OPCServer.
+        Server.Connect(tbOPCServer.Text, "")
+
+        'Create a browser object
+        AnOPCServerBrowser = Nothing
+        AnOPCServerBrowser = Server.CreateBrowser
+        AnOPCServerBrowser.MoveToRoot()
+
+        'Recurse through the dataset
+        Call Browser("root")
+
+        Dim i As Long
+        For i = 1 To TagCountPub
+            Me.cmbOPCag.Items.Add(TagNamesArrPub2(i))
+        Next
+        ' The flag is set only after a full fill. If Connect or browsing throws, the next
+        ' drop-down tries again. Once it is set, changing the server text does not refill the
+        ' list.
+        flgFilledFromBrowser = True
+    End Sub
+
+    Private Sub Browser(ByRef bNodeName As String)
+        Dim bFlatNodename As String
+        Dim bLeaf As String
+        Dim bBranch As String
+        Dim ConstructedItemID As String
+        Dim lorg As Long
+        Dim lFilter As String
+
+        Dim Nodes(2) As String
+
+        lorg = AnOPCServerBrowser.Organization
+        lFilter = AnOPCServerBrowser.Filter
+
+        Call AnOPCServerBrowser.ShowBranches()
+
+
+
+        Dim branchCount As Integer = AnOPCServerBrowser.Count
+
+        ' ShowBranches is called again on each pass because ShowLeafs below replaces the browser's
+        ' list, so Item(i) must be read from a fresh branch list. The count was captured once at
+        ' 442.
+        For i As Integer = 1 To branchCount
+            Call AnOPCServerBrowser.ShowBranches()
+            bFlatNodename = AnOPCServerBrowser.Item(i)
+            bBranch = AnOPCServerBrowser.Item(i)
+            AnOPCServerBrowser.MoveDown(AnOPCServerBrowser.Item(i))
+
+
+            AnOPCServerBrowser.ShowLeafs()
+
+            Dim leafCount As Integer = AnOPCServerBrowser.Count
+            For ii As Integer = 1 To leafCount
+                bFlatNodename = AnOPCServerBrowser.Item(ii)
+                ConstructedItemID = ""
+
+
+                ' Leaves directly under the _System and _Hints branches are not added to the tag
+                ' list.
+                If bBranch <> "_System" And bBranch <> "_Hints" Then
+                    If bNodeName <> "root" Then
+                        ' The ID is the parent name, the branch and the leaf. For example,
+                        ' "Line1", "Motor" and "Speed" give "Line1.Motor.Speed". At the root it is
+                        ' just "Motor.Speed".
+                        ConstructedItemID = bNodeName + "." + bBranch + "." + bFlatNodename
+                    Else
+                        ConstructedItemID = bBranch + "." + bFlatNodename
+                    End If
+                    ' The count is raised before storing, so names occupy indexes 1 to
+                    ' TagCountPub, matching the loop at 419.
+                    Module1.TagCountPub = Module1.TagCountPub + 1
+                    Module1.TagNamesArrPub2(Module1.TagCountPub) = ConstructedItemID
+                End If
+            Next
+
+            Call AnOPCServerBrowser.ShowBranches()
+
+            Dim brCount As Integer = AnOPCServerBrowser.Count
+
+
+            If brCount > 0 Then
+                Call Browser(bBranch)
+            Else
+
+            End If
+            ' This undoes the MoveDown at 448. Without it, the next sibling branch would be looked
+            ' up under the wrong node.
+            Call AnOPCServerBrowser.MoveUp()
+
+        Next
+
+    End Sub
+#End Region
+
+    Private Sub SelectItems1_Click(ByVal sender As System.Object, _
+                   ByVal e As System.EventArgs) Handles SelectItems1.Click
+        dlgSelectItem3.ItemID.Text = cmbOPCag.Text
+        ' The item dialog gets the saved server, so an unsaved edit in tbOPCServer is not used
+        ' here.
+        dlgSelectItem3.lclOPCserver = m_StateSelector.OPCServer
+        If dlgSelectItem3.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            ' The combo text is replaced only when the dialog returns OK.
+            cmbOPCag.Text = dlgSelectItem3.ItemID.Text
+        Else
+
+        End If
+    End Sub
+
+    Friend Sub getIngredientsFromDataset(ByVal dsIngredients As DataSet)
+        Dim i As Short
+        Dim r As DataRow
+    End Sub
+
+    Private Sub Button2_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.Close()
+    End Sub
+    Private Sub SelectItems2_Click(ByVal sender As System.Object, _
+                                  ByVal e As System.EventArgs)
+        dlgSelectItem3.ItemID.Text = Me.cmbOPCag.Text
+        dlgSelectItem3.lclOPCserver = m_StateSelector.OPCServer
+        If dlgSelectItem3.ShowDialog() = Windows.Forms.DialogResult.OK Then
+
+
+        End If
+    End Sub
+
+    Private Sub Button3_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    End Sub
+
+    Private Sub cmbOPCag_SelectedIndexChanged(ByVal sender As Object, _
+                      ByVal e As System.EventArgs) Handles cmbOPCag.SelectedIndexChanged
+
+    End Sub
+    Private Sub cmbOPCag2_DropDown(ByVal sender As Object, ByVal e As System.EventArgs)
+        If (flgFilledFromBrowser = False) Then
+            Call FillTagsFromServerBrowser()
+        End If
+    End Sub
+
+    Private Sub cmbStateTriggerType_SelectedIndexChanged(ByVal sender As System.Object, _
+                     ByVal e As System.EventArgs)
+
+
+    End Sub
+
+    Private Sub txtOutValuePressed_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtOutValuePressed.TextChanged
+
+    End Sub
+
+    Private Sub txtOutValueReleased_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtOutValueReleased.TextChanged
+
+    End Sub
+
+    Private Sub txtIOScanRate_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtIOScanRate.TextChanged
+
+    End Sub
+
+    Private Sub cmbStateTriggerType_DropDown(ByVal sender As Object, ByVal e As System.EventArgs)
+
+    End Sub
+
+    Private Sub cmbStateTriggerType_SelectedIndexChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+
+    End Sub
+
+    Private Sub chkDisplayReurnedValue_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+
+    End Sub
+
+    Private Sub chkToggleButEnable_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkToggleButEnable.CheckedChanged
+
+    End Sub
+
+    Private Sub chkImageStatesEnable_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+
+    End Sub
+
+    Private Sub tbOPCServer_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tbOPCServer.TextChanged
+
+    End Sub
+
+    Private Sub PictureBox1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox1.Click
+
+    End Sub
+End Class
