@@ -1201,7 +1201,7 @@ ErrHandler:
 
     Private Sub Group_DataChange(ByVal TransactionID As Integer, ByVal NumItems As Integer, _
     ByRef ClientHandles As System.Array, ByRef ItemValues As System.Array, _
-    ByRef Qualities As System.Array, ByRef TimeStamps As System.Array)
+    ByRef Qualities As System.Array, ByRef TimeStamps As System.Array) Handles Group.DataChange
         ' the event reads the value from the specified object passed by the server to the group then triggers this event for us to write the values ino our array
         'if using events, this is a better way then doing syncread
 

@@ -384,7 +384,7 @@ Friend Class ppBasics
     ''' </summary>
     Private Sub FillTagsFromServerBrowser()
 
-        Server = New OPCServerClass
+        Server = New OPCAutomation.OPCServerClass
         Server.Connect(m_StateSelector.OPCServer, "")
         AnOPCServerBrowser = Nothing
         ' Replaces any browser left from an earlier call. Browser() below moves this object's

@@ -136,7 +136,7 @@ Partial Class ppBasicsN
 
     Private Sub FillTagsFromServerBrowser()
         Dim lCount As Long
-        Server = New OPCServerClass()
+        Server = New OPCAutomation.OPCServerClass()
         ' This connects to the server stored on the component, not the one in tbOPCServer, so a
         ' newly chosen server is only browsed after Apply or OK.
         Server.Connect(m_StateSelector.OPCServer, "")

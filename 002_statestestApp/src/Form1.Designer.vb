@@ -129,7 +129,7 @@ Partial Class Form1
         CStates14.trigger3 = "0"
         CStates14.trigger4 = "0"
         Me.OpcStatesIOn1.StatesSettings = CStates14
-        Me.OpcStatesIOn1.StateTriggerType = StatesOpcIOn.OPCStatesIOn.EnBitState.ValueIndex
+        Me.OpcStatesIOn1.StateTriggerType = StatesOpcIOn.OPCStatesIOn.EnBitState.ValueType
         Me.OpcStatesIOn1.TabIndex = 11
         Me.OpcStatesIOn1.ToggleButEnable = True
         '

@@ -142,3 +142,24 @@ Friend Class SelectedEditorTagOut
         Return option_2
     End Function
 End Class
+
+''' <summary>
+''' Modal editor for StatesSettings: StatesProps edits the control's settings and OK gives them back.
+''' </summary>
+Friend Class StatesTypeEditor
+    Inherits UITypeEditor
+    Public Overrides Function GetEditStyle(ByVal context As System.ComponentModel.ITypeDescriptorContext) As System.Drawing.Design.UITypeEditorEditStyle
+        Return UITypeEditorEditStyle.Modal
+    End Function
+    Public Overrides Function EditValue(ByVal context As System.ComponentModel.ITypeDescriptorContext, ByVal provider As System.IServiceProvider, ByVal value As Object) As Object
+        Dim editorService As System.Windows.Forms.Design.IWindowsFormsEditorService = _
+            CType(provider.GetService(GetType(System.Windows.Forms.Design.IWindowsFormsEditorService)), System.Windows.Forms.Design.IWindowsFormsEditorService)
+        If editorService Is Nothing Then Return value
+        Dim m_StateSelector As OPCStatesIOn = CType(context.Instance, OPCStatesIOn)
+        Dim dlg As New StatesProps
+        dlg.f = m_StateSelector.StatesSettings
+        If dlg.ShowDialog() <> DialogResult.OK Then Return value
+        context.OnComponentChanged()
+        Return dlg.f
+    End Function
+End Class

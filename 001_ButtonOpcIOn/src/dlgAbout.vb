@@ -1,0 +1,13 @@
+''' <summary>
+''' About box: the library's name and version, and an OK button.
+''' </summary>
+Friend Class dlgAbout
+    Private Sub dlgAbout_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        LabelProduct.Text = My.Application.Info.AssemblyName
+        LabelVersion.Text = "Version " & My.Application.Info.Version.ToString()
+    End Sub
+
+    Private Sub OKButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles OKButton.Click
+        Me.Close()
+    End Sub
+End Class
