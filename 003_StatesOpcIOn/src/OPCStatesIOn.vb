@@ -1185,15 +1185,15 @@ ErrorHandler:
     End Sub
 
     ''' <summary>
-    ''' Collects only the output item's server handle. OPC_TagItemIN stays in the group. The handle
-    ''' and error arrays are 1-based, and element 0 is unused.
+    ''' Collects the output and input items' server handles, so that AddItemNew can add both again.
+    ''' The handle and error arrays are 1-based, and element 0 is unused.
     ''' </summary>
     Private Sub OPCRemoveItemsNew()
         Dim ItemCount As Integer = 1
         If Not Group Is Nothing Then
             If Group.OPCItems.Count <> 0 Then
                 Try
-                    Dim RemoveServerHandles(ItemCount) As Integer
+                    Dim RemoveServerHandles(ItemCount + 1) As Integer
                     Dim RemoveErrors As System.Array
                     Dim RemoveCount As Short = 0
                     For ItemIndex As Short = 1 To ItemCount
@@ -1201,6 +1201,9 @@ ErrorHandler:
                             RemoveCount += 1
                             RemoveServerHandles(RemoveCount) = OPC_TagItemOut.ServerHandle
                             OPC_TagItemOut = Nothing
+                            RemoveCount += 1
+                            RemoveServerHandles(RemoveCount) = OPC_TagItemIN.ServerHandle
+                            OPC_TagItemIN = Nothing
                         End If
                     Next
                     Group.OPCItems.Remove(RemoveCount, RemoveServerHandles, RemoveErrors)
@@ -1577,8 +1580,8 @@ ErrorHandler:
 
         DoOPCtimerState = True
 
-        If Not Me.DesignMode Then
-            ' Timer3 fires one more second later for the initial refresh.
+        If Not Me.DesignMode AndAlso Group IsNot Nothing Then
+            ' Timer3 fires one more second later for the initial refresh, once connected.
             Timer3.Enabled = True
         End If
         
