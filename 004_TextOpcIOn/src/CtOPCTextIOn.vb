@@ -1148,7 +1148,8 @@ AddGroup_Error:
                             ' Both references are dropped here, so ReadValueIO and writes need
                             ' AddItemNew again.
                             RemoveHandles(RemoveCnt) = OPC_TagItemOut.ServerHandle
-                            RemoveHandles(RemoveCnt + 1) = OPC_TagItemIn.ServerHandle
+                            RemoveCnt = RemoveCnt + 1
+                            RemoveHandles(RemoveCnt) = OPC_TagItemIn.ServerHandle
                             OPC_TagItemOut = Nothing
                             OPC_TagItemIn = Nothing
                         End If
@@ -1640,9 +1641,9 @@ AddGroup_Error:
             ' This snapshot lets AsyncWrite skip writing when the operator confirms the value
             ' unchanged.
             OldValue = Text1.Text
-            KPstart = True
 
             If m_KeypadEnable = True Then
+                KPstart = True
 
                 ' Only Nothing falls back to the tag name. An empty description is still passed to
                 ' the keypad.
@@ -1732,6 +1733,7 @@ AddGroup_Error:
                 Exit Sub
             End If
             StopTextUpdate = False
+            WriteIOValue = Text1.Text
             AsyncWrite()
         End If
         InEditMode = False
