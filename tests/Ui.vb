@@ -50,7 +50,7 @@ Friend Module Ui
         Dim Text As String = Nothing
         OnDialog(Function(F) F.GetType().Name = "MessageBoxForm", Sub(F)
                                                                     Text = CStr(Field(F, "msgbox_text"))
-                                                                    F.Close()
+                                                                    CType(Field(F, "buttons"), Button())(0).PerformClick()
                                                                 End Sub)
         Return Function() Text
     End Function
