@@ -125,13 +125,7 @@ Public Class ButtonTests
             Assert.Contains(Tag, Button.TagNamesArrPub)
             Assert.Contains("Channel1.Mode", Button.TagNamesArrPub)
 
-            Dim Shown As String = Nothing
-            OnDialog(Function(F) TypeOf F Is dlgAbout, Sub(F)
-                                                          Shown = CType(F, dlgAbout).LabelProduct.Text
-                                                          CType(F, dlgAbout).OKButton.PerformClick()
-                                                      End Sub)
-            Button.ShowAboutBox()
-            Assert.Equal("ButtonOpcIOn", Shown)
+            Assert.Equal("ButtonOpcIOn", AboutBoxProduct(AddressOf Button.ShowAboutBox))
 
             Button.ExitAx()
             Assert.Null(Button.Server)

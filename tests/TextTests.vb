@@ -177,13 +177,7 @@ Public Class TextTests
             Assert.Equal(6, Text.TagCountPub)
             Assert.Contains("IC6.Setup.JobName", Text.TagNamesArrPub)
 
-            Dim Shown As String = Nothing
-            OnDialog(Function(F) TypeOf F Is dlgAbout, Sub(F)
-                                                          Shown = CType(F, dlgAbout).LabelProduct.Text
-                                                          CType(F, dlgAbout).OKButton.PerformClick()
-                                                      End Sub)
-            Text.ShowAboutBox()
-            Assert.Equal("TextOpcIOn", Shown)
+            Assert.Equal("TextOpcIOn", AboutBoxProduct(AddressOf Text.ShowAboutBox))
 
             Text.ExitAx()
             Assert.Null(Text.Server)

@@ -56,6 +56,19 @@ Friend Module Ui
     End Function
 
     ''' <summary>
+    ''' Runs Show, which opens an about box, presses its OK and gives back the name it showed.
+    ''' </summary>
+    Public Function AboutBoxProduct(ByVal Show As Action) As String
+        Dim Shown As String = Nothing
+        OnDialog(Function(F) F.Name = "dlgAbout", Sub(F)
+                                                     Shown = CType(Field(F, "_LabelProduct"), Label).Text
+                                                     CType(Field(F, "_OKButton"), Button).PerformClick()
+                                                 End Sub)
+        Show()
+        Return Shown
+    End Function
+
+    ''' <summary>
     ''' A control's non-public field, such as a form's or control's inner controls.
     ''' </summary>
     Public Function Field(ByVal Owner As Object, ByVal Name As String) As Object
