@@ -10,7 +10,8 @@ Public Class ButtonTests
 
     ''' <summary>
     ''' Job 2: on Load the button connects to the server named in OPCserverDefaults.txt when its
-    ''' OPCServer is still "none", with one group at IOScanRateMilliSec holding OutAddress.
+    ''' OPCServer is still "none", with one group at IOScanRateMilliSec holding OutAddress;
+    ''' disposing its window lets the connection go (job 6).
     ''' </summary>
     <Fact>
     Public Sub ConnectsOnLoadToTheDefaultServer()
@@ -24,6 +25,7 @@ Public Class ButtonTests
                 Assert.Equal(1, Button.Group.OPCItems.Count)
                 Assert.Equal(4, Button.ReadValueIO())
             End Using
+            Assert.Null(Button.Server)
         Finally
             IO.File.Delete("OPCserverDefaults.txt")
         End Try
