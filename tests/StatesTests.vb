@@ -4,12 +4,14 @@ Imports StatesOpcIOn
 
 Public Class StatesTests
     ''' <summary>
-    ''' A text-mode states control on the shared tag, shown and connected.
+    ''' A text-mode states control on the shared tag, shown and connected; disposing it closes its
+    ''' window.
     ''' </summary>
     Private Shared Function Connected(ByVal Settings As cStates1, ByVal TriggerType As OPCStatesIOn.EnBitState) As OPCStatesIOn
         Dim States As New OPCStatesIOn With {.OPCServer = Server, .OPCTagStatesIn = Tag, .OPCTagButtonOut = Tag, .IOScanRateMilliSec = 50, _
                                              .OutValuePressed = "1", .OutValueReleased = "0", .StatesSettings = Settings, .StateTriggerType = TriggerType}
-        Host(States)
+        Dim Window As Form = Host(States)
+        AddHandler States.Disposed, Sub() Window.Dispose()
         Assert.True(WaitFor(Function() States.Group IsNot Nothing AndAlso States.Caption <> "Right Click Props"))
         Return States
     End Function

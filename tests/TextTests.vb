@@ -62,8 +62,9 @@ Public Class TextTests
     End Sub
 
     ''' <summary>
-    ''' Job 13: a click opens the keypad; OK refuses a value outside the limits, then writes the
-    ''' entry back through scale and offset; Cancel writes nothing; ReadOnlyIO raises mouseClick2.
+    ''' Job 13: a click opens the keypad, whose keys edit the entry; OK refuses a value outside the
+    ''' limits, then writes the entry back through scale and offset; Cancel writes nothing;
+    ''' ReadOnlyIO raises mouseClick2.
     ''' </summary>
     <Fact>
     Public Sub KeypadEntryIsCheckedAndWritten()
@@ -98,6 +99,8 @@ Public Class TextTests
             Assert.Equal(49, DeviceValue())
 
             OnDialog(Function(F) TypeOf F Is frmKeyPad2, Sub(F)
+                                                            CType(F, frmKeyPad2)._cmdButton_8.PerformClick()
+                                                            CType(F, frmKeyPad2).cmdClear.PerformClick()
                                                             CType(F, frmKeyPad2)._cmdButton_4.PerformClick()
                                                             CType(F, frmKeyPad2).cmdOk.PerformClick()
                                                         End Sub)
