@@ -154,6 +154,8 @@ Public Class StatesTests
 
             States.ExitAx()
             Assert.Null(States.Server)
+
+            Assert.Equal("StatesOpcIOn", AboutBoxProduct(AddressOf States.ShowAboutBox))
         End Using
     End Sub
 End Class

@@ -60,11 +60,12 @@ Friend Module Ui
     ''' </summary>
     Public Function AboutBoxProduct(ByVal Show As Action) As String
         Dim Shown As String = Nothing
-        OnDialog(Function(F) F.Name = "dlgAbout", Sub(F)
-                                                     Shown = CType(Field(F, "_LabelProduct"), Label).Text
-                                                     CType(Field(F, "_OKButton"), Button).PerformClick()
-                                                 End Sub)
+        Dim Watch As Timer = OnDialog(Function(F) F.Name = "dlgAbout", Sub(F)
+                                                                     Shown = CType(Field(F, "_LabelProduct"), Label).Text
+                                                                     CType(Field(F, "_OKButton"), Button).PerformClick()
+                                                                 End Sub)
         Show()
+        Watch.Stop()
         Return Shown
     End Function
 

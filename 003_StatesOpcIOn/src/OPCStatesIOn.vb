@@ -605,6 +605,10 @@ System.ComponentModel.Category("Settings for States Display")> _
 #Region "Methods"
 
     Public Sub ShowAboutBox()
+        Dim my_dlg As New dlgAbout
+        my_dlg.ShowDialog()
+        my_dlg.Close()
+        my_dlg = Nothing
     End Sub
 
     Public Overrides Sub Refresh()
