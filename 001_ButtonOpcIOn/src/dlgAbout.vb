@@ -3,8 +3,9 @@
 ''' </summary>
 Friend Class dlgAbout
     Private Sub dlgAbout_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        LabelProduct.Text = My.Application.Info.AssemblyName
-        LabelVersion.Text = "Version " & My.Application.Info.Version.ToString()
+        Dim Info As New ApplicationServices.AssemblyInfo(GetType(dlgAbout).Assembly)
+        LabelProduct.Text = Info.AssemblyName
+        LabelVersion.Text = "Version " & Info.Version.ToString()
     End Sub
 
     Private Sub OKButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles OKButton.Click
