@@ -11,10 +11,17 @@ Public Class ButtonTests
     ''' <summary>
     ''' Job 2: on Load the button connects to the server named in OPCserverDefaults.txt when its
     ''' OPCServer is still "none", with one group at IOScanRateMilliSec holding OutAddress;
-    ''' disposing its window lets the connection go (job 6).
+    ''' disposing its window lets the connection go (job 6). A server it cannot reach is reported.
     ''' </summary>
     <Fact>
     Public Sub ConnectsOnLoadToTheDefaultServer()
+        Dim Failure As Func(Of String) = OnMessageBox()
+        Dim Unreached As New OPCButtonIOn With {.OPCServer = "No.Such.Server", .OutAddress = Tag}
+        Using Host(Unreached)
+            Assert.Contains("Class not registered", Failure())
+            Assert.Null(Unreached.Server)
+        End Using
+
         IO.File.WriteAllText("OPCserverDefaults.txt", Server)
         Try
             Dim Button As New OPCButtonIOn With {.OutAddress = Tag, .IOScanRateMilliSec = 120}
@@ -104,8 +111,8 @@ Public Class ButtonTests
     End Sub
 
     ''' <summary>
-    ''' Job 6: read and write, the paused group, the tag list from the server's browser, the about
-    ''' box and ExitAx.
+    ''' Job 6: read and write, the paused group, the tag list from the server's browser (full names
+    ''' at any depth, and leaves at the root), the about box and ExitAx.
     ''' </summary>
     <Fact>
     Public Sub PublicMethodsReachTheServer()
@@ -126,6 +133,11 @@ Public Class ButtonTests
             Assert.Equal(6, Button.TagCountPub)
             Assert.Contains(Tag, Button.TagNamesArrPub)
             Assert.Contains("Channel1.Mode", Button.TagNamesArrPub)
+            Dim Deep As New OPCButtonIOn With {.OPCServer = "Simulation.Server.1", .OutAddress = "Heartbeat"}
+            Using Host(Deep)
+                Deep.FillTagsFromServerBrowser()
+                Assert.Equal({"Heartbeat", "Random.Int4", "Bucket.Real8", "Plant.Line1.Motor.Speed"}, Deep.TagNamesArrPub.Skip(1).Take(Deep.TagCountPub))
+            End Using
 
             Assert.Equal("ButtonOpcIOn", AboutBoxProduct(AddressOf Button.ShowAboutBox))
 

@@ -131,6 +131,40 @@ Public Class DesignTests
     End Sub
 
     ''' <summary>
+    ''' Job 19, through the settings dialogs that carry the pages' fields: a cancelled server browse
+    ''' keeps the server, and one that cannot be reached is reported; the tag list names every tag,
+    ''' at any depth and at the root, once each time a dialog fills it; OK saves a typed server.
+    ''' </summary>
+    <Fact>
+    Public Sub SettingsDialogsListTheTagsAndSaveTheServer()
+        Using Dialog As New ButtonOpcIOn.ppBasics3 With {.m_StateSelector = New ButtonOpcIOn.OPCButtonIOn With {.OPCServer = Server}}
+            Dialog.Show()
+            OnDialog(Function(F) TypeOf F Is ButtonOpcIOn.ConnectDlg, Sub(F) CType(F, ButtonOpcIOn.ConnectDlg).Command1.PerformClick())
+            Dialog.BrowseServers.PerformClick()
+            Assert.Equal(Server, Dialog.tbOPCServer.Text)
+            Dim Failure As Func(Of String) = OnMessageBox()
+            Dialog.tbOPCServer.Text = "No.Such.Server"
+            Raise(Dialog.cmbOPCag, "DropDown", EventArgs.Empty)
+            Assert.StartsWith("Class not registered", Failure())
+        End Using
+        For Each Round As Integer In {1, 2}
+            Using Dialog As New ButtonOpcIOn.ppBasics3 With {.m_StateSelector = New ButtonOpcIOn.OPCButtonIOn With {.OPCServer = "Simulation.Server.1"}}
+                Dialog.Show()
+                Raise(Dialog.cmbOPCag, "DropDown", EventArgs.Empty)
+                Assert.Equal({"Heartbeat", "Random.Int4", "Bucket.Real8", "Plant.Line1.Motor.Speed"}, Dialog.cmbOPCag.Items.Cast(Of String)())
+            End Using
+        Next
+
+        Dim States As New StatesOpcIOn.OPCStatesIOn With {.OPCServer = Server}
+        Using Dialog As New StatesOpcIOn.ppBasics3 With {.m_StateSelector = States}
+            Dialog.Show()
+            Dialog.tbOPCServer.Text = "Simulation.Server.1"
+            Dialog.Button3.PerformClick()
+        End Using
+        Assert.Equal("Simulation.Server.1", States.OPCServer)
+    End Sub
+
+    ''' <summary>
     ''' Job 20: each control's designer offers smart tags under an "Appearance" header.
     ''' </summary>
     <Fact>

@@ -18,7 +18,8 @@ Public Class StatesTests
 
     ''' <summary>
     ''' Job 7: one second after Load the control runs the demo check, connects both items, shows
-    ''' the error look, then refreshes once; with no server it says so and does not connect.
+    ''' the error look, then refreshes once; with no server, or one it cannot reach, it says so and
+    ''' does not connect.
     ''' </summary>
     <Fact>
     Public Sub ConnectsOneSecondAfterLoadThenRefreshes()
@@ -41,6 +42,15 @@ Public Class StatesTests
             Assert.True(WaitFor(Function() Message() IsNot Nothing))
             Assert.StartsWith("No OPC Server set", Message())
             Assert.Null(Unset.Server)
+            Pump(1500)
+        End Using
+
+        Message = OnMessageBox()
+        Dim Unreached As New OPCStatesIOn With {.OPCServer = "No.Such.Server"}
+        Using Host(Unreached)
+            Assert.True(WaitFor(Function() Message() IsNot Nothing))
+            Assert.Contains("Class not registered", Message())
+            Assert.Null(Unreached.Server)
             Pump(1500)
         End Using
     End Sub
@@ -96,12 +106,20 @@ Public Class StatesTests
     End Sub
 
     ''' <summary>
-    ''' Job 9: press writes OutValuePressed and release OutValueReleased; in toggle mode a press
-    ''' writes the opposite of the out tag; in demo mode presses stop after the demo time.
+    ''' Job 9: press writes OutValuePressed and release OutValueReleased, and nothing before setup;
+    ''' in toggle mode a press writes the opposite of the out tag; in demo mode presses stop after
+    ''' the demo time.
     ''' </summary>
     <Fact>
     Public Sub ButtonOutWritesPressAndRelease()
         SimulatedDevice.SetTag(Server, Tag, 0)
+        Dim Early As New OPCStatesIOn With {.OPCServer = Server, .OPCTagStatesIn = Tag, .OPCTagButtonOut = Tag, .OutValuePressed = "1", .OutValueReleased = "0"}
+        Using Host(Early)
+            MouseDown(Early.Command1)
+            MouseUp(Early.Command1)
+            Assert.Equal(0, DeviceValue())
+        End Using
+
         Using States As OPCStatesIOn = Connected(New cStates1, OPCStatesIOn.EnBitState.ValueType)
             MouseDown(States.Command1)
             Assert.Equal(1, DeviceValue())

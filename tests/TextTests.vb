@@ -10,7 +10,8 @@ Public Class TextTests
 
     ''' <summary>
     ''' Job 11: on Load with OPCenable the text box connects its in tag and its out tag, which is the
-    ''' in tag when left empty; with OPCenable off it does not connect.
+    ''' in tag when left empty; with OPCenable off it does not connect, nor with a server it cannot
+    ''' reach, which it reports.
     ''' </summary>
     <Fact>
     Public Sub ConnectsOnLoadWhenEnabled()
@@ -24,12 +25,18 @@ Public Class TextTests
         Using Host(Off)
             Assert.Null(Off.Server)
         End Using
+        Dim Failure As Func(Of String) = OnMessageBox()
+        Dim Unreached As New CtOPCTextIOn With {.OPCServer = "No.Such.Server", .OPCioTagName = Tag}
+        Using Host(Unreached)
+            Assert.Contains("Class not registered", Failure())
+        End Using
+        Assert.Null(Unreached.Server)
     End Sub
 
     ''' <summary>
     ''' Job 12: the value is shown offset, scaled and formatted, strings cut to FormatStrLen from
     ''' FormatStrStartPos, "?" on bad quality; ValueIO carries the raw value, and IOScale and IoOffset
-    ''' redisplay at once.
+    ''' redisplay at once, leaving a Boolean unscaled and needing no connection.
     ''' </summary>
     <Fact>
     Public Sub ShowsTheValueScaledAndFormatted()
@@ -58,13 +65,23 @@ Public Class TextTests
             SimulatedDevice.SetTag(Server, Tag, 11)
             Pump(300)
             Assert.Equal("Bracket", Text.Text)
+
+            SimulatedDevice.SetTag(Server, "IC6.Setup.Running", False)
+            Text.OPCioTagName = "IC6.Setup.Running"
+            Assert.True(WaitFor(Function() Text.Text = "False"))
+            Text.IOScale = 3
+            Assert.Equal("False", Text.Text)
+        End Using
+        Dim Off As New CtOPCTextIOn With {.OPCenable = False}
+        Using Host(Off)
+            Off.IOScale = 2
         End Using
     End Sub
 
     ''' <summary>
-    ''' Job 13: a click opens the keypad, whose keys edit the entry; OK refuses a value outside the
-    ''' limits, then writes the entry back through scale and offset; Cancel writes nothing;
-    ''' ReadOnlyIO raises mouseClick2.
+    ''' Job 13: a click opens the keypad, whose keys edit the entry (the sign key also after a press
+    ''' on the empty box); OK refuses a value outside the limits, then writes the entry back through
+    ''' scale and offset; Cancel writes nothing; ReadOnlyIO raises mouseClick2.
     ''' </summary>
     <Fact>
     Public Sub KeypadEntryIsCheckedAndWritten()
@@ -98,13 +115,19 @@ Public Class TextTests
             Click(Text.Text1)
             Assert.Equal(49, DeviceValue())
 
+            Dim Signed As String = Nothing
             OnDialog(Function(F) TypeOf F Is frmKeyPad2, Sub(F)
-                                                            CType(F, frmKeyPad2)._cmdButton_8.PerformClick()
-                                                            CType(F, frmKeyPad2).cmdClear.PerformClick()
-                                                            CType(F, frmKeyPad2)._cmdButton_4.PerformClick()
-                                                            CType(F, frmKeyPad2).cmdOk.PerformClick()
+                                                            Dim Pad As frmKeyPad2 = F
+                                                            For Each Key As Button In {Pad._cmdButton_8, Pad.cmdClear, Pad.PlusMinus, Pad._cmdButton_4, Pad.PlusMinus}
+                                                                Key.PerformClick()
+                                                            Next
+                                                            Signed = Pad.txtValue.Text
+                                                            Pad.cmdClear.PerformClick()
+                                                            Pad._cmdButton_4.PerformClick()
+                                                            Pad.cmdOk.PerformClick()
                                                         End Sub)
             Click(Text.Text1)
+            Assert.Equal("-4", Signed)
             Assert.Equal(6, DeviceValue())
 
             Dim Clicked As Boolean
@@ -150,8 +173,9 @@ Public Class TextTests
     End Sub
 
     ''' <summary>
-    ''' Job 15: the public read and write calls, the sync write's error text, the tag list, the
-    ''' paused group, the about box and ExitAx.
+    ''' Job 15: the public read and write calls, to the out tag, the sync write's error text, also for
+    ''' a non-number, the tag list (full names at any depth, and leaves at the root), the paused group,
+    ''' the about box and ExitAx.
     ''' </summary>
     <Fact>
     Public Sub PublicMethodsReachTheServer()
@@ -168,6 +192,10 @@ Public Class TextTests
             Assert.True(WaitFor(Function() Text.Text = "13"))
             Text.WriteValueIOSync(1.0E+20, ErrorText)
             Assert.Equal("error", ErrorText)
+            ErrorText = "unset"
+            OnMessageBox()
+            Text.WriteValueIOSync("abc", ErrorText)
+            Assert.Equal("error", ErrorText)
 
             Text.DataUpdateEnable = False
             SimulatedDevice.SetTag(Server, Tag, 14)
@@ -179,6 +207,21 @@ Public Class TextTests
             Text.FillTagsFromServerBrowser()
             Assert.Equal(6, Text.TagCountPub)
             Assert.Contains("IC6.Setup.JobName", Text.TagNamesArrPub)
+            Dim Deep As New CtOPCTextIOn With {.OPCServer = "Simulation.Server.1", .OPCioTagName = "Heartbeat"}
+            Using Host(Deep)
+                Deep.FillTagsFromServerBrowser()
+                Assert.Equal({"Heartbeat", "Random.Int4", "Bucket.Real8", "Plant.Line1.Motor.Speed"}, Deep.TagNamesArrPub.Skip(1).Take(Deep.TagCountPub))
+            End Using
+
+            SimulatedDevice.SetTag(Server, "IC6.Current.LayerCount", 40)
+            Dim Split As New CtOPCTextIOn With {.OPCServer = Server, .OPCioTagName = Tag, .OPCioTagNameOut = "IC6.Current.LayerCount", .IOScanRateMilliSec = 50}
+            Using Host(Split)
+                Split.WriteValueIO(21)
+                Assert.True(WaitFor(Function() Split.ReadValueIO() = 21))
+                Split.WriteValueIOSync(22, ErrorText)
+                Assert.True(WaitFor(Function() Split.ReadValueIO() = 22))
+                Assert.Equal(14, DeviceValue())
+            End Using
 
             Assert.Equal("TextOpcIOn", AboutBoxProduct(AddressOf Text.ShowAboutBox))
 

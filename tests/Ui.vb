@@ -85,7 +85,7 @@ Friend Module Ui
     ''' Raises a control event as Windows Forms does, through its protected On method.
     ''' </summary>
     Public Sub Raise(ByVal Target As Control, ByVal EventName As String, ByVal Args As EventArgs)
-        GetType(Control).GetMethod("On" & EventName, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Target, New Object() {Args})
+        Target.GetType().GetMethod("On" & EventName, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Target, New Object() {Args})
     End Sub
 
     Public Sub MouseDown(ByVal Target As Control)

@@ -114,7 +114,7 @@
 		Label1.Size = New System.Drawing.Size(113, 17)
 		Label1.TabIndex = 3
 		Label1.Text = "Node"
-		Me.AcceptButton = Me.Command1
+		Me.AcceptButton = Me.Connect
 		Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 14.0!)
 		Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
 		Me.BackColor = System.Drawing.SystemColors.Control

@@ -20,15 +20,15 @@ Friend Class ConnectDlg
 	End Sub
 	
 	'UPGRADE_WARNING: Event ConnectDlg.Activate has a new behavior. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="2EED02CB-5C0E-4DC1-AE94-4FAA3A30F51A"'
-	Private Sub ConnectDlg_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Activated
-		' Activated fires each time the form regains focus, so the list is rebuilt and Text1 reset
-		' to the stored default every time.
+	Private Sub ConnectDlg_Shown(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Shown
+		' Shown fires once each time the dialog opens, so a name typed into Text1 is not reset
+		' when the form regains focus.
 		Call FillServers()
 	End Sub
 	
 	'UPGRADE_WARNING: Event ConnectDlg.Load has a new behavior. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="88B12AE1-6DE0-48A0-86F1-60C0686C026A"'
 	Private Sub ConnectDlg_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
-		' Server must exist before Activated runs FillServers, which is why it is created in Load.
+		' Server must exist before Shown runs FillServers, which is why it is created in Load.
 		Server = New OPCAutomation.OPCServerClass
 	End Sub
 	
@@ -87,6 +87,8 @@ Friend Class ConnectDlg
         ' False overwrites the file each time, and the relative path resolves against the current
         ' directory.
         My.Computer.FileSystem.WriteAllText("OPCserverDefaults.txt", fServerName, False)
+        ' FillServers preselects this default the next time.
+        SaveSetting("CT Modbus OPC Server", "VBClient", "Server", fServerName)
 
 
 		Me.Cursor = System.Windows.Forms.Cursors.Default
@@ -111,6 +113,8 @@ Connect_Click_Error:
 		
 		' ExitAx sets Server to Nothing, so a second call stops here.
 		If Server Is Nothing Then Exit Sub
+		' 6 is OPCDisconnected: after Cancel, or a failed Connect, there is nothing to close.
+		If Server.ServerState = 6 Then Exit Sub
 
 		' close down if active
 		Server.OPCGroups.RemoveAll()

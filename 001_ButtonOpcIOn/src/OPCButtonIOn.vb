@@ -211,7 +211,8 @@ Partial Public Class OPCButtonIOn
                 Exit Sub
             End If
         End If
-        If Me.Enabled Then
+        ' With no item (connect or add failed), a press writes nothing.
+        If Me.Enabled AndAlso OPC_TagItemOut IsNot Nothing Then
             AsyncTransactionID = 0
             ReplyType = 1
             ctrlr = m_OutAddress
@@ -255,7 +256,7 @@ Partial Public Class OPCButtonIOn
         ' With equal pressed and released values, nothing is written on release.
         If m_OutValuePressed = m_OutValueReleased Then
         Else
-            If Me.Enabled Then
+            If Me.Enabled AndAlso OPC_TagItemOut IsNot Nothing Then
                 ' Only momentary mode writes the released value; in toggle mode the press already
                 ' wrote the new state.
                 If m_ToggleButEnable = False Then
@@ -567,6 +568,7 @@ Partial Public Class OPCButtonIOn
         Dim my_dlg As New dlgAbout
         my_dlg.ShowDialog()
         my_dlg.Close()
+        my_dlg.Dispose()
         my_dlg = Nothing
     End Sub
     Public Overrides Sub Refresh()
@@ -744,7 +746,7 @@ ErrHandler:
                         ' Hresults holds one code per removed item; non-zero means that item
                         ' failed even when the call itself succeeded.
                         If Hresults(j) <> 0 Then
-                            MessageBox.Show("OPC server remove item failed with error: " + Hresults(j), "OPC remove item", MessageBoxButtons.OK)
+                            MessageBox.Show("OPC server remove item failed with error: " & Hresults(j), "OPC remove item", MessageBoxButtons.OK)
                         End If
                     Next
                     Exit Try
@@ -782,7 +784,7 @@ ErrHandler:
                     Dim j As Short
                     For j = 1 To ItemCount
                         If Hresults(j) <> 0 Then
-                            MessageBox.Show("OPC server remove item failed with error: " + Hresults(j), "OPC remove item", MessageBoxButtons.OK)
+                            MessageBox.Show("OPC server remove item failed with error: " & Hresults(j), "OPC remove item", MessageBoxButtons.OK)
                         End If
                     Next
                     Exit Try
@@ -831,6 +833,15 @@ ErrHandler:
         MyFilter = AnOPCServerBrowser.Filter
 
         ReDim branchnames(2)
+        ' Leaves directly at the root sit under no branch and are listed by their own name.
+        If bNodeName = "root" Then
+            AnOPCServerBrowser.ShowLeafs()
+            For i = 1 To AnOPCServerBrowser.Count()
+                TagCountPub = TagCountPub + 1
+                If TagCountPub > UBound(TagNamesArrPub) Then ReDim Preserve TagNamesArrPub(2 * TagCountPub)
+                TagNamesArrPub(TagCountPub) = AnOPCServerBrowser.Item(i)
+            Next i
+        End If
         AnOPCServerBrowser.ShowBranches()
         ic = AnOPCServerBrowser.Count()
 
@@ -847,7 +858,7 @@ ErrHandler:
             For j = 1 To BC
                 nodeName = AnOPCServerBrowser.Item(j)
                 If bNodeName <> "root" Then
-                    ' bNodeName is only the immediate parent branch. From root, branch "Plant"
+                    ' bNodeName is the full path of the parent branch. From root, branch "Plant"
                     ' with leaf "Temp" gives "Plant.Temp"; in the nested call for "Plant", branch
                     ' "Line1" with leaf "Speed" gives "Plant.Line1.Speed".
                     tagbuild = bNodeName + "." + myName + "." + nodeName
@@ -855,16 +866,16 @@ ErrHandler:
                 Else
                     tagbuild = myName + "." + nodeName
                 End If
-                ' Names are stored from index 1 up to MAXTAGS (5000); one name more than that
-                ' raises an index error and ends the browse.
+                ' Names are stored from index 1; the array grows past MAXTAGS (5000) when needed.
                 TagCountPub = TagCountPub + 1
+                If TagCountPub > UBound(TagNamesArrPub) Then ReDim Preserve TagNamesArrPub(2 * TagCountPub)
                 TagNamesArrPub(TagCountPub) = tagbuild
             Next j
             AnOPCServerBrowser.ShowBranches()
             Dim B2 As Short
             B2 = AnOPCServerBrowser.Count()
             If B2 > 0 Then
-                Call Browser(myName)
+                Call Browser(If(bNodeName <> "root", bNodeName + "." + myName, myName))
             Else
 
             End If
@@ -895,7 +906,13 @@ ErrHandler:
         If Not Me.DesignMode Then
             UseEvents = True
             Server = New OPCAutomation.OPCServer
-            Server.Connect(m_OPCServer)
+            Try
+                Server.Connect(m_OPCServer)
+            Catch ex As Exception
+                MsgBox("OPC server connect failed with exception: " & ex.Message, MsgBoxStyle.OkOnly, "OPCInterface Exception")
+                Server = Nothing
+                Exit Sub
+            End Try
             ' This default is replaced by the UpdateRate that AddGroup sets from
             ' IOScanRateMilliSec, so the scan rate actually used is that property, 250 ms unless
             ' changed.
@@ -1123,7 +1140,7 @@ ErrHandler:
 
 
     Event Click(ByVal Sender As System.Object, ByVal e As System.EventArgs)
-    Private Sub OPCButtonIOn_Click(ByVal Sender As Object, ByVal e As System.EventArgs) Handles Me.Click
+    Private Sub OPCButtonIOn_Click(ByVal Sender As Object, ByVal e As System.EventArgs) Handles MyBase.Click, Command1.Click
 
         RaiseEvent mouseClick2()
     End Sub
@@ -1134,8 +1151,8 @@ ErrHandler:
     Event Resize(ByVal Sender As System.Object, ByVal e As System.EventArgs)
 
     ''' <summary>
-    ''' The default server is read only while OPCServer is still "none". The whole file text becomes
-    ''' the server name, and the path is relative to the current directory.
+    ''' The default server is read only while OPCServer is still "none". The file's text, trimmed,
+    ''' becomes the server name, and the path is relative to the current directory.
     ''' </summary>
     Private Sub OPCButtonIOn_ControlAdded(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ControlEventArgs) Handles Me.ControlAdded
         Try
@@ -1145,7 +1162,7 @@ ErrHandler:
 
 
                         If System.IO.File.Exists("OPCserverDefaults.txt") Then
-                            lastServer = My.Computer.FileSystem.ReadAllText("OPCserverDefaults.txt")
+                            lastServer = My.Computer.FileSystem.ReadAllText("OPCserverDefaults.txt").Trim()
                             m_OPCServer = lastServer
                         Else
 
@@ -1159,7 +1176,7 @@ ErrHandler:
 
 
                         If System.IO.File.Exists("OPCserverDefaults.txt") Then
-                            lastServer = My.Computer.FileSystem.ReadAllText("OPCserverDefaults.txt")
+                            lastServer = My.Computer.FileSystem.ReadAllText("OPCserverDefaults.txt").Trim()
                             m_OPCServer = lastServer
                         Else
 

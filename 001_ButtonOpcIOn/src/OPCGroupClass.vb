@@ -248,7 +248,7 @@ AddOPCItem_ERROR:
          RemoveOPCItem = True
          Exit Function
       Else
-         Error_Renamed = CInt(Err.Number = Errors(1))
+         Error_Renamed = Errors(1)
       End If
 
 ' A nonzero server error also falls through to here, so it is shown and False is returned.

@@ -50,6 +50,7 @@ Public Class PropItemEditor
 		End If
 
 		context.OnComponentChanged()
+		LoadDlg.Dispose()
 		Return CurVal
 	End Function 'EditValue
 End Class 'PropItemEditor

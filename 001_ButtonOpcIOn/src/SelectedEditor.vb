@@ -49,6 +49,7 @@ Class SelectedEditor
 		' retained edits are through the object.
 
 		Dim retvalue As String = fBox.fServerName
+		fBox.Dispose()
 
 		' This command forces Update By verb from the IDE tHat really only applies to
 		' a property we have just edited with a modern keystring value. So -  far so good...

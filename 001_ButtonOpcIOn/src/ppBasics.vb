@@ -17,7 +17,7 @@ Friend Class ppBasics
     Inherits System.Windows.Forms.Design.ComponentEditorPage
     ''' <summary>
     ''' Set only after the tag list has been filled completely. The dropdown then stops rebuilding
-    ''' it, so the list is built at most once per page instance.
+    ''' it until the server in tbOPCServer changes.
     ''' </summary>
     Private flgFilledFromBrowser As Boolean
     ''' <summary>
@@ -58,7 +58,7 @@ Friend Class ppBasics
     Private lblSelectedColor As System.Windows.Forms.Label
     Private lblDeselectedColor As System.Windows.Forms.Label
     Private lblLineStyle As System.Windows.Forms.Label
-    Private dlgSelectColor As System.Windows.Forms.ColorDialog
+    Private dlgSelectColor As New System.Windows.Forms.ColorDialog
     Private dlgSelectColor2 As ConnectDlg
     Private dlgSelectItem3 As AddItem3
     Private dlgppBasics2 As System.Windows.Forms.Form
@@ -291,6 +291,8 @@ Friend Class ppBasics
         Me.Controls.Add(Me.GroupBox1)
         Me.Controls.Add(Me.SelectItems1)
         Me.Controls.Add(Me.cmbOPCag)
+        CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.PictureBox2, System.ComponentModel.ISupportInitialize).EndInit()
         Me.Name = "ppBasics2"
         Me.Text = "ppBasics2"
         Me.GroupBox1.ResumeLayout(False)
@@ -358,11 +360,11 @@ Friend Class ppBasics
     End Sub
 
     Private Sub BrowseServers_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BrowseServers.Click
-        ' The dialog result is not checked.
-        dlgSelectColor2.ShowDialog()
-        ' The box is overwritten with fServerName however the dialog was closed.
-        tbOPCServer.Text = dlgSelectColor2.fServerName
-        SetDirty()
+        ' Only a server that the dialog connected to with OK replaces the one in the box.
+        If dlgSelectColor2.ShowDialog() = DialogResult.OK Then
+            tbOPCServer.Text = dlgSelectColor2.fServerName
+            SetDirty()
+        End If
 
     End Sub
 
@@ -379,13 +381,18 @@ Friend Class ppBasics
     End Sub
 
     ''' <summary>
-    ''' Connects to the server saved on the component, not the text in tbOPCServer. A server picked
-    ''' on this page is browsed only after it has been saved.
+    ''' Connects to the server in tbOPCServer, so a server picked on this page is browsed before it
+    ''' is saved. A server that cannot be reached is reported and leaves the list as it was.
     ''' </summary>
     Private Sub FillTagsFromServerBrowser()
 
         Server = New OPCAutomation.OPCServerClass
-        Server.Connect(m_StateSelector.OPCServer, "")
+        Try
+            Server.Connect(tbOPCServer.Text, "")
+        Catch ex As System.Runtime.InteropServices.COMException
+            MsgBox(Server.GetErrorString(ex.ErrorCode), MsgBoxStyle.OkOnly, "OPC Server")
+            Exit Sub
+        End Try
         AnOPCServerBrowser = Nothing
         ' Replaces any browser left from an earlier call. Browser() below moves this object's
         ' position and depends on it.
@@ -395,9 +402,12 @@ Friend Class ppBasics
         AnOPCServerBrowser.MoveToRoot()
         ' "root" is a marker meaning top level, so a real branch named "root" is treated the same
         ' way.
+        ' The list is built afresh from index 1, because TagCountPub is incremented before each
+        ' store.
+        TagCountPub = 0
+        cmbOPCag.Items.Clear()
         Browser("root")
-        ' TagNamesArrPub2 is filled from index 1, because TagCountPub is incremented before each
-        ' store. This routine does not reset TagCountPub.
+        Server.Disconnect()
         For ItemIDN = 1 To TagCountPub
             cmbOPCag.Items.Add(TagNamesArrPub2(CInt(ItemIDN)))
         Next ItemIDN
@@ -416,6 +426,15 @@ Friend Class ppBasics
         Dim Count As Integer
         Dim ItemID As String
         Dim b As String
+        ' Leaves directly at the root sit under no branch and are listed by their own name.
+        If bNodeName = "root" Then
+            AnOPCServerBrowser.ShowLeafs(Missing.Value)
+            For X = 1 To AnOPCServerBrowser.Count
+                TagCountPub = TagCountPub + 1
+                If TagCountPub > UBound(TagNamesArrPub2) Then ReDim Preserve TagNamesArrPub2(2 * TagCountPub)
+                TagNamesArrPub2(TagCountPub) = AnOPCServerBrowser.Item(X)
+            Next X
+        End If
         AnOPCServerBrowser.ShowBranches()
         Count = AnOPCServerBrowser.Count
         ' Count is read once. The loop assumes the branch list at this level does not change while
@@ -428,8 +447,7 @@ Friend Class ppBasics
             b = AnOPCServerBrowser.Item(X)
             ' Each MoveDown must be matched by the MoveUp at the end of this iteration.
             AnOPCServerBrowser.MoveDown(AnOPCServerBrowser.Item(X))
-            ' Only leaves one level below the starting branch are collected. Leaves sitting
-            ' directly at the starting level are never listed.
+            ' The leaves one level below the starting branch; those at the root are listed above.
             AnOPCServerBrowser.ShowLeafs(Missing.Value)
             Dim Count2 As Integer = AnOPCServerBrowser.Count
             Dim Y As Integer
@@ -440,16 +458,17 @@ Friend Class ppBasics
                 ' walked further down.
                 If b = "_System" Or b = "_Hints" Then
                 Else
-                    ' bNodeName holds only the immediate parent branch, not the full path. For
-                    ' example, leaf "Speed" under root branch "Line1" gives "Line1.Speed". Leaf
-                    ' "Run" under "Line1" then "Motor" gives "Line1.Motor.Run". One level deeper,
-                    ' "Motor.Sub.Leaf" starts at "Motor".
+                    ' bNodeName holds the full path of the parent branch. For example, leaf
+                    ' "Speed" under root branch "Line1" gives "Line1.Speed". Leaf "Run" under
+                    ' "Line1" then "Motor" gives "Line1.Motor.Run", and one level deeper
+                    ' "Line1.Motor.Sub.Leaf".
                     If Not bNodeName = "root" Then
                         fullbname = bNodeName + "." + b + "." + ItemID
                     Else
                         fullbname = b + "." + ItemID
                     End If
                     TagCountPub = TagCountPub + 1
+                    If TagCountPub > UBound(TagNamesArrPub2) Then ReDim Preserve TagNamesArrPub2(2 * TagCountPub)
                     TagNamesArrPub2(TagCountPub) = fullbname
                 End If
             Next Y
@@ -458,9 +477,9 @@ Friend Class ppBasics
             AnOPCServerBrowser.ShowBranches()
             Dim NodeCount As Integer = AnOPCServerBrowser.Count
             If NodeCount > 0 Then
-                ' The branch name b is passed down as the parent part of the names built one level
+                ' The path down to b is passed on as the parent part of the names built one level
                 ' deeper.
-                Call Browser(b)
+                Call Browser(If(Not bNodeName = "root", bNodeName + "." + b, b))
             Else
             End If
             ' Returns to the level whose branches the loop is indexing.
@@ -474,8 +493,8 @@ Friend Class ppBasics
     ''' </summary>
     Private Sub SelectItems1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SelectItems1.Click
         dlgSelectItem3.ItemID.Text = cmbOPCag.Text
-        ' The picker gets the server saved on the component, not the unsaved text in tbOPCServer.
-        dlgSelectItem3.lclOPCserver = m_StateSelector.OPCServer
+        ' The picker gets the server in tbOPCServer, saved or not.
+        dlgSelectItem3.lclOPCserver = tbOPCServer.Text
         If dlgSelectItem3.ShowDialog() = DialogResult.OK Then
             cmbOPCag.Text = dlgSelectItem3.ItemID.Text
             SetDirty()
@@ -495,6 +514,18 @@ Friend Class ppBasics
 
     Private Sub tbOPCTag_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tbOPCTag.TextChanged
 
+    End Sub
+
+    ''' <summary>
+    ''' A new server also has its own tags listed at the next drop-down.
+    ''' </summary>
+    Private Sub tbOPCServer_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tbOPCServer.TextChanged
+        flgFilledFromBrowser = False
+        SetDirty()
+    End Sub
+
+    Private Sub cmbOPCag_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbOPCag.TextChanged
+        SetDirty()
     End Sub
 
     Private Sub txtOutValueReleased_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtOutValueReleased.TextChanged

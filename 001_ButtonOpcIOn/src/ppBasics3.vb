@@ -38,9 +38,10 @@ Friend Class ppBasics3
 
     Private Sub BrowseServers_Click(ByVal sender As System.Object, _
                    ByVal e As System.EventArgs) Handles BrowseServers.Click
-        dlgSelectColor2.ShowDialog()
-        ' The text box is overwritten after the dialog closes, whatever button closed it.
-        tbOPCServer.Text = dlgSelectColor2.fServerName
+        ' Only a server that the dialog connected to with OK replaces the one in the text box.
+        If dlgSelectColor2.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            tbOPCServer.Text = dlgSelectColor2.fServerName
+        End If
     End Sub
 
     Private Sub cmbOPCag_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbOPCag.DropDown
@@ -52,24 +53,31 @@ Friend Class ppBasics3
     Private Sub FillTagsFromServerBrowser()
         Server = New OPCServer
         ' This connects to whatever is in the text box now, not the saved
-        ' m_StateSelector.OPCServer.
-        Server.Connect(tbOPCServer.Text, "")
+        ' m_StateSelector.OPCServer. A server that cannot be reached is reported.
+        Try
+            Server.Connect(tbOPCServer.Text, "")
+        Catch ex As System.Runtime.InteropServices.COMException
+            MsgBox(Server.GetErrorString(ex.ErrorCode), MsgBoxStyle.OkOnly, "OPC Server")
+            Exit Sub
+        End Try
 
         'Create a browser object
         AnOPCServerBrowser = Nothing
         AnOPCServerBrowser = Server.CreateBrowser
         AnOPCServerBrowser.MoveToRoot()
 
-        'Recurse through the dataset
+        'Recurse through the dataset, listing the tags afresh from index 1
+        Module1.TagCountPub = 0
+        Me.cmbOPCag.Items.Clear()
         Call Browser("root")
+        Server.Disconnect()
 
         Dim i As Long
         For i = 1 To TagCountPub
             Me.cmbOPCag.Items.Add(TagNamesArrPub2(i))
         Next
-        ' The flag is set only after a full fill. If Connect or browsing throws, the next
-        ' drop-down tries again. Once it is set, changing the server text does not refill the
-        ' list.
+        ' The flag is set only after a full fill. If Connect or browsing fails, the next
+        ' drop-down tries again, and so does one after the server text changes.
         flgFilledFromBrowser = True
     End Sub
 
@@ -85,6 +93,16 @@ Friend Class ppBasics3
 
         lorg = AnOPCServerBrowser.Organization
         lFilter = AnOPCServerBrowser.Filter
+
+        ' Leaves directly at the root sit under no branch and are listed by their own name.
+        If bNodeName = "root" Then
+            Call AnOPCServerBrowser.ShowLeafs()
+            For i As Integer = 1 To AnOPCServerBrowser.Count
+                Module1.TagCountPub = Module1.TagCountPub + 1
+                If Module1.TagCountPub > UBound(Module1.TagNamesArrPub2) Then ReDim Preserve Module1.TagNamesArrPub2(2 * Module1.TagCountPub)
+                Module1.TagNamesArrPub2(Module1.TagCountPub) = AnOPCServerBrowser.Item(i)
+            Next
+        End If
 
         Call AnOPCServerBrowser.ShowBranches()
 
@@ -114,7 +132,7 @@ Friend Class ppBasics3
                 ' list.
                 If bBranch <> "_System" And bBranch <> "_Hints" Then
                     If bNodeName <> "root" Then
-                        ' The ID is the parent name, the branch and the leaf. For example,
+                        ' The ID is the parent's full path, the branch and the leaf. For example,
                         ' "Line1", "Motor" and "Speed" give "Line1.Motor.Speed". At the root it is
                         ' just "Motor.Speed".
                         ConstructedItemID = bNodeName + "." + bBranch + "." + bFlatNodename
@@ -124,6 +142,7 @@ Friend Class ppBasics3
                     ' The count is raised before storing, so names occupy indexes 1 to
                     ' TagCountPub, matching the loop at 419.
                     Module1.TagCountPub = Module1.TagCountPub + 1
+                    If Module1.TagCountPub > UBound(Module1.TagNamesArrPub2) Then ReDim Preserve Module1.TagNamesArrPub2(2 * Module1.TagCountPub)
                     Module1.TagNamesArrPub2(Module1.TagCountPub) = ConstructedItemID
                 End If
             Next
@@ -134,7 +153,7 @@ Friend Class ppBasics3
 
 
             If brCount > 0 Then
-                Call Browser(bBranch)
+                Call Browser(If(bNodeName <> "root", bNodeName + "." + bBranch, bBranch))
             Else
 
             End If
@@ -150,9 +169,8 @@ Friend Class ppBasics3
     Private Sub SelectItems1_Click(ByVal sender As System.Object, _
                    ByVal e As System.EventArgs) Handles SelectItems1.Click
         dlgSelectItem3.ItemID.Text = cmbOPCag.Text
-        ' The item dialog gets the saved server, so an unsaved edit in tbOPCServer is not used
-        ' here.
-        dlgSelectItem3.lclOPCserver = m_StateSelector.OPCServer
+        ' The item dialog gets the server in tbOPCServer, saved or not.
+        dlgSelectItem3.lclOPCserver = tbOPCServer.Text
         If dlgSelectItem3.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' The combo text is replaced only when the dialog returns OK.
             cmbOPCag.Text = dlgSelectItem3.ItemID.Text
@@ -173,7 +191,7 @@ Friend Class ppBasics3
     Private Sub SelectItems2_Click(ByVal sender As System.Object, _
                                   ByVal e As System.EventArgs)
         dlgSelectItem3.ItemID.Text = Me.cmbOPCag.Text
-        dlgSelectItem3.lclOPCserver = m_StateSelector.OPCServer
+        dlgSelectItem3.lclOPCserver = tbOPCServer.Text
         If dlgSelectItem3.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
 
@@ -232,7 +250,8 @@ Friend Class ppBasics3
     End Sub
 
     Private Sub tbOPCServer_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tbOPCServer.TextChanged
-
+        ' A new server has its own tags listed at the next drop-down.
+        flgFilledFromBrowser = False
     End Sub
 
     Private Sub PictureBox1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox1.Click

@@ -77,16 +77,15 @@ Partial Class ppBasicsN
         m_StateSelector.ioONCaption = txtToggleONCaption.Text
         m_StateSelector.ioOFFCaption = txtToggleOFFCaption.Text
         m_StateSelector.ToggleButEnable = chkToggleButEnable.Checked
-        ' Empty or non-numeric text makes CInt throw here. The fields above are then already
-        ' written and the three image settings below are not.
-        m_StateSelector.IOScanRateMilliSec = CInt(txtIOScanRate.Text)
+        ' Empty or non-numeric text keeps the scan rate as it was.
+        If IsNumeric(txtIOScanRate.Text) Then m_StateSelector.IOScanRateMilliSec = CInt(txtIOScanRate.Text)
 
         m_StateSelector.ImageONstate = PictureBox1.Image
         m_StateSelector.ImageOFFstate = PictureBox2.Image
         m_StateSelector.ImageStatesEnable = chkToggleImageEnable.Checked
 
     End Sub
-    Dim dlgSelectColor As ColorDialog
+    Dim dlgSelectColor As New ColorDialog
     Dim dlgSelectColor2 As ConnectDlg
     Dim dlgSelectItem3 As AddItem3
     Dim dlgppBasics2 As Form
@@ -114,10 +113,11 @@ Partial Class ppBasicsN
 
 
     Private Sub BrowseServers_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BrowseServers.Click
-        dlgSelectColor2.ShowDialog()
-        ' The server name is copied however the dialog was closed.
-        tbOPCServer.Text = dlgSelectColor2.fServerName
-        SetDirty()
+        ' Only a server that the dialog connected to with OK replaces the one in the box.
+        If dlgSelectColor2.ShowDialog() = DialogResult.OK Then
+            tbOPCServer.Text = dlgSelectColor2.fServerName
+            SetDirty()
+        End If
     End Sub
 
     Private Sub cmbOPCag_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbOPCag.Click
@@ -137,27 +137,35 @@ Partial Class ppBasicsN
     Private Sub FillTagsFromServerBrowser()
         Dim lCount As Long
         Server = New OPCAutomation.OPCServerClass()
-        ' This connects to the server stored on the component, not the one in tbOPCServer, so a
-        ' newly chosen server is only browsed after Apply or OK.
-        Server.Connect(m_StateSelector.OPCServer, "")
+        ' This connects to the server in tbOPCServer, so a newly chosen server is browsed before
+        ' Apply or OK. A server that cannot be reached is reported.
+        Try
+            Server.Connect(tbOPCServer.Text, "")
+        Catch ex As System.Runtime.InteropServices.COMException
+            MsgBox(Server.GetErrorString(ex.ErrorCode), MsgBoxStyle.OkOnly, "OPC Server")
+            Exit Sub
+        End Try
         AnOPCServerBrowser = Nothing
         AnOPCServerBrowser = Server.CreateBrowser()
         AnOPCServerBrowser.MoveToRoot()
+        ' Browser increments TagCountPub before storing, so names sit at indexes 1 to TagCountPub
+        ' of a list built afresh.
+        TagCountPub = 0
+        cmbOPCag.Items.Clear()
         Browser("root")
-        ' Browser increments TagCountPub before storing, so names sit at indexes 1 to TagCountPub.
+        Server.Disconnect()
         For lCount = 1 To TagCountPub
             cmbOPCag.Items.Add(TagNamesArrPub2(CInt(lCount)))
         Next lCount
-        ' The list is filled once per page instance. Later drop-downs skip the browse, so names
-        ' are not added twice.
+        ' Later drop-downs skip the browse until the server in tbOPCServer changes.
         flgFilledFromBrowser = True
     End Sub
 
     ''' <summary>
     ''' Walks the server tree depth first. Each branch gives its leaf names, then the walk descends
-    ''' if the branch has sub-branches. A name is prefixed only with its immediate parent: root
+    ''' if the branch has sub-branches. A name is prefixed with the full path of its parent: root
     ''' branch Line1 with leaf Start gives "Line1.Start", and its branch Motor with leaf Run gives
-    ''' "Line1.Motor.Run".
+    ''' "Line1.Motor.Run". Leaves at the root are listed by their own name.
     ''' </summary>
     Private Sub Browser(ByRef bNodeName As String)
         Dim branch As String
@@ -171,6 +179,14 @@ Partial Class ppBasicsN
         lType = AnOPCServerBrowser.Organization
         Filter = AnOPCServerBrowser.Filter
         ReDim leaf(2)
+        If bNodeName = "root" Then
+            AnOPCServerBrowser.ShowLeafs()
+            For lCount = 1 To AnOPCServerBrowser.Count
+                TagCountPub = TagCountPub + 1
+                If TagCountPub > UBound(TagNamesArrPub2) Then ReDim Preserve TagNamesArrPub2(2 * TagCountPub)
+                TagNamesArrPub2(TagCountPub) = AnOPCServerBrowser.Item(lCount)
+            Next lCount
+        End If
         AnOPCServerBrowser.ShowBranches()
         Dim lCount1 As Integer
         lCount1 = AnOPCServerBrowser.Count
@@ -199,6 +215,7 @@ Partial Class ppBasicsN
                         fullname = branch & "." & leafName
                     End If
                     TagCountPub = TagCountPub + 1
+                    If TagCountPub > UBound(TagNamesArrPub2) Then ReDim Preserve TagNamesArrPub2(2 * TagCountPub)
                     TagNamesArrPub2(TagCountPub) = fullname
                 End If
             Next lCount2
@@ -207,7 +224,7 @@ Partial Class ppBasicsN
             lCount5 = AnOPCServerBrowser.Count
             ' Recursion happens only when the current branch has sub-branches.
             If lCount5 > 0 Then
-                Browser(branch)
+                Browser(If(bNodeName <> "root", bNodeName & "." & branch, branch))
             Else
             End If
             AnOPCServerBrowser.MoveUp()
@@ -216,7 +233,7 @@ Partial Class ppBasicsN
 
     Private Sub SelectItems1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectItems1.Click
         dlgSelectItem3.ItemID.Text = cmbOPCag.Text
-        dlgSelectItem3.lclOPCserver = m_StateSelector.OPCServer
+        dlgSelectItem3.lclOPCserver = tbOPCServer.Text
         If dlgSelectItem3.ShowDialog = Windows.Forms.DialogResult.OK Then
             cmbOPCag.Text = dlgSelectItem3.ItemID.Text
             SetDirty()
@@ -264,6 +281,7 @@ Partial Class ppBasicsN
     End Sub
 
     Private Sub tbOPCServer_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tbOPCServer.TextChanged
+        flgFilledFromBrowser = False
         SetDirty()
     End Sub
 
@@ -283,8 +301,11 @@ Partial Class ppBasicsN
             Dim fullname As String
             fullname = OpenFileDialog1.FileName  'Return full path with file name
 
-            ' The Bitmap keeps its source file open for as long as the image lives.
-            Dim m_Image As New System.Drawing.Bitmap(fullname)
+            ' A copy of the file's image, so the file is not held open.
+            Dim m_Image As System.Drawing.Bitmap
+            Using Source As New System.Drawing.Bitmap(fullname)
+                m_Image = New System.Drawing.Bitmap(Source)
+            End Using
             PictureBox1.Image = m_Image
             SetDirty()
         End If
@@ -301,8 +322,11 @@ Partial Class ppBasicsN
             Dim fullname As String
             fullname = OpenFileDialog1.FileName  'Return full path with file name
 
-            ' The Bitmap keeps its source file open for as long as the image lives.
-            Dim m_Image2 As New System.Drawing.Bitmap(fullname)
+            ' A copy of the file's image, so the file is not held open.
+            Dim m_Image2 As System.Drawing.Bitmap
+            Using Source As New System.Drawing.Bitmap(fullname)
+                m_Image2 = New System.Drawing.Bitmap(Source)
+            End Using
             PictureBox2.Image = m_Image2
             SetDirty()
         End If

@@ -608,6 +608,7 @@ System.ComponentModel.Category("Settings for States Display")> _
         Dim my_dlg As New dlgAbout
         my_dlg.ShowDialog()
         my_dlg.Close()
+        my_dlg.Dispose()
         my_dlg = Nothing
     End Sub
 
@@ -679,7 +680,7 @@ System.ComponentModel.Category("Settings for States Display")> _
                         Dim bitValue As Integer
                         Dim intBitIn As Integer
 
-                        If m_State1Value < 17 Then
+                        If Val(_States1.trigger1) < 17 Then
 
                             ' The mask is 2 to the power trigger1. For example, trigger1 = 3 gives
                             ' 8, and ValIn = 12 has that bit set.
@@ -707,7 +708,7 @@ System.ComponentModel.Category("Settings for States Display")> _
 
                         End If
 
-                        If m_State2Value < 17 Then
+                        If Val(_States1.trigger2) < 17 Then
                             bitValue = Math.Pow(2, _States1.trigger2)
 
                             intBitIn = ValIn And bitValue
@@ -729,7 +730,7 @@ System.ComponentModel.Category("Settings for States Display")> _
 
                         End If
 
-                        If m_State3Value < 17 Then
+                        If Val(_States1.trigger3) < 17 Then
                             bitValue = Math.Pow(2, _States1.trigger3)
 
                             intBitIn = ValIn And bitValue
@@ -752,7 +753,7 @@ System.ComponentModel.Category("Settings for States Display")> _
                         End If
 
 
-                        If m_State4Value < 17 Then
+                        If Val(_States1.trigger4) < 17 Then
                             bitValue = Math.Pow(2, _States1.trigger4)
 
                             intBitIn = ValIn And bitValue
@@ -849,6 +850,7 @@ System.ComponentModel.Category("Settings for States Display")> _
                         Case Else
                             ChangeStateEv(0, ValIn)
                             OldState = 0
+                            StateFlash = False
 
                     End Select
 
@@ -1021,7 +1023,8 @@ System.ComponentModel.Category("Settings for States Display")> _
             End If
         End If
 
-        If Enabled Then
+        ' Before setup, or with no output item, a press writes nothing.
+        If Enabled AndAlso OPC_TagItemOut IsNot Nothing Then
             Dim DataValueMin As Integer
 
             ' Toggle mode reads the output tag's current value. If it equals the pressed value,
@@ -1092,14 +1095,14 @@ System.ComponentModel.Category("Settings for States Display")> _
             If Me.DesignMode Then
                 If m_OPCServer = "none" Then
                     If File.Exists("OPCserverDefaults.txt") Then
-                        lastServer = My.Computer.FileSystem.ReadAllText("OPCserverDefaults.txt")
+                        lastServer = My.Computer.FileSystem.ReadAllText("OPCserverDefaults.txt").Trim()
                         m_OPCServer = lastServer
                     End If
                 End If
             Else
                 If m_OPCServer = "none" Then
                     If File.Exists("OPCserverDefaults.txt") Then
-                        lastServer = My.Computer.FileSystem.ReadAllText("OPCserverDefaults.txt")
+                        lastServer = My.Computer.FileSystem.ReadAllText("OPCserverDefaults.txt").Trim()
                         m_OPCServer = lastServer
                     End If
                 End If
@@ -1213,7 +1216,7 @@ ErrorHandler:
                     Group.OPCItems.Remove(RemoveCount, RemoveServerHandles, RemoveErrors)
                     For ErrorIndex As Short = 1 To RemoveCount
                         If RemoveErrors(ErrorIndex) <> 0 Then
-                            MessageBox.Show("OPC server remove item failed with error: " + RemoveErrors(ErrorIndex), "OPC remove item", MessageBoxButtons.OK)
+                            MessageBox.Show("OPC server remove item failed with error: " & RemoveErrors(ErrorIndex), "OPC remove item", MessageBoxButtons.OK)
                         End If
                     Next
                 Catch ex As Exception
@@ -1243,7 +1246,7 @@ ErrorHandler:
                     Group.OPCItems.Remove(RemoveCount, RemoveServerHandles, RemoveErrors)
                     For ErrorIndex As Short = 1 To RemoveCount
                         If RemoveErrors(ErrorIndex) <> 0 Then
-                            MessageBox.Show("OPC server remove item failed with error: " + RemoveErrors(ErrorIndex), "OPC remove item", MessageBoxButtons.OK)
+                            MessageBox.Show("OPC server remove item failed with error: " & RemoveErrors(ErrorIndex), "OPC remove item", MessageBoxButtons.OK)
                         End If
                     Next
                 Catch ex As Exception
@@ -1283,7 +1286,14 @@ ErrorHandler:
                 Exit Sub
             End If
             Server = New OPCAutomation.OPCServer
-            Server.Connect(m_OPCServer, "")
+            ' A server that cannot be reached is reported, and no connection is kept.
+            Try
+                Server.Connect(m_OPCServer, "")
+            Catch ex As Exception
+                MsgBox("OPC server connect failed with exception: " & ex.Message, MsgBoxStyle.OkOnly, "OPCInterface Exception")
+                Server = Nothing
+                Exit Sub
+            End Try
             ' The default rate only applies to groups without their own rate. AddGroup sets
             ' UpdateRate explicitly.
             Server.OPCGroups.DefaultGroupUpdateRate = 200
@@ -1485,7 +1495,7 @@ ErrorHandler:
 
             'if client handle = handle return by the event for this object ,
             'return event value into the text stream
-            If ClientHandles(i) = Me.OPC_TagItemOut.ClientHandle Then
+            If OPC_TagItemOut IsNot Nothing AndAlso ClientHandles(i) = Me.OPC_TagItemOut.ClientHandle Then
                 If Qualities(i) <> 192 Then
                     CurrentIOOutState = "?"
                 Else
@@ -1542,7 +1552,7 @@ ErrorHandler:
     Private Sub Command1_MouseUp1(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Command1.MouseUp
         Dim DataValueMin As Integer
         If m_OutValuePressed = m_OutValueReleased Then Exit Sub
-        If Enabled Then
+        If Enabled AndAlso OPC_TagItemOut IsNot Nothing Then
             If Not m_ToggleButEnable Then
 
 

@@ -51,6 +51,7 @@ Public Class PropItemEditor
         ' Tells the designer the component changed so the form is marked modified; this runs on OK
         ' and on cancel alike.
         context.OnComponentChanged()
+        dlg.Dispose()
         Return option_1
     End Function
 End Class
@@ -76,6 +77,7 @@ Friend Class SelectedEditor
         dlg.fServerName = value
         dlg.ShowDialog()
         Dim serverName As String = dlg.fServerName
+        dlg.Dispose()
         context.OnComponentChanged()
         Return serverName
     End Function
@@ -105,6 +107,7 @@ Friend Class SelectedEditorStates
         Else
 
         End If
+        dlg.Dispose()
         option_3 = 2
         context.OnComponentChanged()
         Return option_3
@@ -139,6 +142,7 @@ Friend Class SelectedEditorTagOut
             option_2 = m_StateSelector.OPCTagButtonOut
         End If
         context.OnComponentChanged()
+        dlg.Dispose()
         Return option_2
     End Function
 End Class
@@ -156,10 +160,11 @@ Friend Class StatesTypeEditor
             CType(provider.GetService(GetType(System.Windows.Forms.Design.IWindowsFormsEditorService)), System.Windows.Forms.Design.IWindowsFormsEditorService)
         If editorService Is Nothing Then Return value
         Dim m_StateSelector As OPCStatesIOn = CType(context.Instance, OPCStatesIOn)
-        Dim dlg As New StatesProps
-        dlg.f = m_StateSelector.StatesSettings
-        If dlg.ShowDialog() <> DialogResult.OK Then Return value
-        context.OnComponentChanged()
-        Return dlg.f
+        Using dlg As New StatesProps
+            dlg.f = m_StateSelector.StatesSettings
+            If dlg.ShowDialog() <> DialogResult.OK Then Return value
+            context.OnComponentChanged()
+            Return dlg.f
+        End Using
     End Function
 End Class

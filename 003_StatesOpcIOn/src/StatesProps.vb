@@ -151,9 +151,11 @@ Public Class StatesProps
                     OpenFileDialog1.Title = "Select a Image File"
                     If OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
                         strFilePath = OpenFileDialog1.FileName
-                        ' GDI+ keeps the file open for the life of this Bitmap. A file it cannot
-                        ' read throws, and the Catch drops the selection.
-                        dgvStates.Rows(iRow).Cells("imagedg").Value = New Bitmap(strFilePath)
+                        ' The cell takes a copy, so GDI+ does not keep the file open. A file it
+                        ' cannot read throws, and the Catch drops the selection.
+                        Using Source As New Bitmap(strFilePath)
+                            dgvStates.Rows(iRow).Cells("imagedg").Value = New Bitmap(Source)
+                        End Using
                     End If
             End Select
 

@@ -117,30 +117,41 @@ Friend Class ppBasics3
     End Sub
 
     Private Sub BrowseServers_Click(sender As System.Object, e As System.EventArgs) Handles BrowseServers.Click
-        ' The server name is read back whatever the dialog returned.
-        dlgSelectColor2.ShowDialog()
-        tbOPCServer.Text = dlgSelectColor2.fServerName
+        ' Only a server that the dialog connected to with OK replaces the one in the text box.
+        If dlgSelectColor2.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            tbOPCServer.Text = dlgSelectColor2.fServerName
+        End If
     End Sub
 
     Private Sub cmbOPCag_DropDown(sender As Object, e As EventArgs) Handles cmbOPCag.DropDown
-        ' The browse runs once per form instance and fills both tag lists at the same time.
+        ' The browse runs once per server named in the text box and fills both tag lists at the
+        ' same time.
         If flgFilledFromBrowser = False Then
             FillTagsFromServerBrowser()
         End If
     End Sub
     ''' <summary>
     ''' Connects to the server named in the text box, then collects tag names depth-first through
-    ''' Browser.
+    ''' Browser. A server that cannot be reached is reported.
     ''' </summary>
     Private Sub FillTagsFromServerBrowser()
         Server = New OPCServer
-        Server.Connect(tbOPCServer.Text, "")
+        Try
+            Server.Connect(tbOPCServer.Text, "")
+        Catch ex As System.Runtime.InteropServices.COMException
+            MsgBox(Server.GetErrorString(ex.ErrorCode), MsgBoxStyle.OkOnly, "OPC Server")
+            Exit Sub
+        End Try
         '*********Get the server browser object********************
         AnOPCServerBrowser = Nothing
         AnOPCServerBrowser = Server.CreateBrowser
         AnOPCServerBrowser.MoveToRoot()
+        TagCountPub = 0
         Browser("root")
-        ' Add all tags to the combo.
+        Server.Disconnect()
+        ' Add all tags to the combo, in place of any listed before.
+        cmbOPCag.Items.Clear()
+        cmbOPCag2.Items.Clear()
         Dim CntrPub As Long
         ' Tag names sit at indexes 1 to TagCountPub, in the order Browser added them.
         For CntrPub = 1 To TagCountPub
@@ -151,8 +162,8 @@ Friend Class ppBasics3
     End Sub
     ''' <summary>
     ''' Recursive walk of the server's address space. A tag is named parent.branch.leaf, or
-    ''' branch.leaf at the root. For example, leaf "Speed" under branch "Motor" under "Line1" gives
-    ''' "Line1.Motor.Speed". Only the immediate parent's name is prefixed.
+    ''' branch.leaf at the root, where parent is the full path. For example, leaf "Speed" under
+    ''' branch "Motor" under "Line1" gives "Line1.Motor.Speed". A leaf at the root keeps its name.
     ''' </summary>
     Private Sub Browser(ByRef bNodeName As String)
         Dim pOPCItemIDs As OPCItemIDs
@@ -169,6 +180,14 @@ Friend Class ppBasics3
         lOrganization = AnOPCServerBrowser.Organization
         lFilter = AnOPCServerBrowser.Filter
         ReDim vItemIDs(0 To 2)
+        If bNodeName = "root" Then
+            AnOPCServerBrowser.ShowLeafs()
+            For i = 1 To AnOPCServerBrowser.Count
+                TagCountPub = TagCountPub + 1
+                If TagCountPub > UBound(TagNamesArrPub2) Then ReDim Preserve TagNamesArrPub2(2 * TagCountPub)
+                TagNamesArrPub2(TagCountPub) = AnOPCServerBrowser.Item(i)
+            Next
+        End If
         AnOPCServerBrowser.ShowBranches()
         Dim c As Integer = AnOPCServerBrowser.Count
         '*********Loop through each branch*************************************
@@ -195,6 +214,7 @@ Friend Class ppBasics3
                         tmpTagName = tempName & "." & tempstr
                     End If
                     TagCountPub = TagCountPub + 1
+                    If TagCountPub > UBound(TagNamesArrPub2) Then ReDim Preserve TagNamesArrPub2(2 * TagCountPub)
                     TagNamesArrPub2(TagCountPub) = tmpTagName
                 End If
             Next
@@ -203,7 +223,7 @@ Friend Class ppBasics3
             AnOPCServerBrowser.ShowBranches()
             count = AnOPCServerBrowser.Count
             If count > 0 Then
-                Call Browser(tempName)
+                Call Browser(If(bNodeName <> "root", bNodeName & "." & tempName, tempName))
             Else
             End If
             AnOPCServerBrowser.MoveUp()
@@ -214,11 +234,11 @@ Friend Class ppBasics3
 
     ''' <summary>
     ''' Pre-fills the picker with the current tag. On Cancel, the saved tag is restored and any
-    ''' typed text is dropped. The server passed is the saved one, not the text box's contents.
+    ''' typed text is dropped. The server passed is the text box's, saved or not.
     ''' </summary>
     Private Sub SelectItems1_Click(sender As Object, e As EventArgs) Handles SelectItems1.Click
         dlgSelectItem3.ItemID.Text = cmbOPCag.Text
-        dlgSelectItem3.lclOPCserver = Me.m_StateSelector.OPCServer
+        dlgSelectItem3.lclOPCserver = tbOPCServer.Text
         If dlgSelectItem3.ShowDialog() = Windows.Forms.DialogResult.OK Then
             cmbOPCag.Text = dlgSelectItem3.ItemID.Text
         Else
@@ -241,7 +261,7 @@ Friend Class ppBasics3
     End Sub
     Private Sub SelectItems2_Click(sender As Object, e As EventArgs) Handles SelectItems2.Click
         dlgSelectItem3.ItemID.Text = cmbOPCag2.Text
-        dlgSelectItem3.lclOPCserver = Me.m_StateSelector.OPCServer
+        dlgSelectItem3.lclOPCserver = tbOPCServer.Text
         If dlgSelectItem3.ShowDialog() = Windows.Forms.DialogResult.OK Then
             cmbOPCag2.Text = dlgSelectItem3.ItemID.Text
         Else
@@ -288,8 +308,11 @@ Friend Class ppBasics3
                     If (OpenFileDialog1.ShowDialog() = DialogResult.OK) Then
                         ImagePath = OpenFileDialog1.FileName
                         ' If the file cannot be loaded as an image, the exception lands in the
-                        ' Catch and the cell keeps its old image.
-                        dgvStates.Rows(rowCntr).Cells.Item("imagedg").Value = New Bitmap(ImagePath)
+                        ' Catch and the cell keeps its old image. The cell takes a copy, so the
+                        ' file is not held open.
+                        Using Source As New Bitmap(ImagePath)
+                            dgvStates.Rows(rowCntr).Cells.Item("imagedg").Value = New Bitmap(Source)
+                        End Using
                     End If
             End Select
         Catch ex As Exception
@@ -332,7 +355,7 @@ Friend Class ppBasics3
         m_StateSelector._States1.Font4 = dgvStates.Rows.Item(3).Cells("Fontdg").Style.Font
         m_StateSelector._States1.Image4 = dgvStates.Rows.Item(3).Cells("Imagedg").Value
 
-        tbOPCServer.Text = Me.m_StateSelector.OPCServer
+        Me.m_StateSelector.OPCServer = tbOPCServer.Text
         Me.m_StateSelector.OPCTagButtonOut = cmbOPCag.Text
         Me.m_StateSelector.OPCTagStatesIn = cmbOPCag2.Text
         Me.m_StateSelector.OutValuePressed = txtOutValuePressed.Text
@@ -396,7 +419,8 @@ Friend Class ppBasics3
     End Sub
 
     Private Sub tbOPCServer_TextChanged(sender As Object, e As EventArgs) Handles tbOPCServer.TextChanged
-
+        ' A new server has its own tags listed at the next drop-down.
+        flgFilledFromBrowser = False
     End Sub
 
     Private Sub dgvStates_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvStates.CellContentClick

@@ -204,8 +204,10 @@ Friend Class ppBasicsN
 					Dim dlgA As DialogResult = OpenFileDialog1.ShowDialog()
 					If dlgA = DialogResult.OK Then
 						Dim str1 As String = OpenFileDialog1.FileName
-
-						dgvStates.Rows(rw).Cells("imagedg").Value = New Bitmap(str1)
+						' The cell takes a copy, so the file is not held open.
+						Using Source As New Bitmap(str1)
+							dgvStates.Rows(rw).Cells("imagedg").Value = New Bitmap(Source)
+						End Using
 					End If
 
 			End Select
@@ -223,10 +225,11 @@ Friend Class ppBasicsN
 
 
 	Private Sub BrowseServers_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BrowseServers.Click
-		dlgSelectColor2.ShowDialog()
-		' The box takes fServerName whether or not the dialog was confirmed.
-		tbOPCServer.Text = dlgSelectColor2.fServerName
-		SetDirty()
+		' Only a server that the dialog connected to with OK replaces the one in the box.
+		If dlgSelectColor2.ShowDialog() = DialogResult.OK Then
+			tbOPCServer.Text = dlgSelectColor2.fServerName
+			SetDirty()
+		End If
 	End Sub
 
 	Private Sub cmbOPCag_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbOPCag.Click
@@ -255,22 +258,31 @@ Friend Class ppBasicsN
 		Dim i As Long
 
 		Server = New OPCAutomation.OPCServer
-		' Connects with the server saved on the control, not the text in tbOPCServer. A server
-		' picked on this page is browsed only after it has been saved.
-		Server.Connect(m_StateSelector.OPCServer, "")
+		' Connects with the server in tbOPCServer, so a server picked on this page is browsed
+		' before it is saved. A server that cannot be reached is reported.
+		Try
+			Server.Connect(tbOPCServer.Text, "")
+		Catch ex As System.Runtime.InteropServices.COMException
+			MsgBox(Server.GetErrorString(ex.ErrorCode), MsgBoxStyle.OkOnly, "OPC Server")
+			Exit Sub
+		End Try
 		AnOPCServerBrowser = Nothing
 		AnOPCServerBrowser = Server.CreateBrowser
 		'fills comboboxes with tags using OPCServerBrowser
 		AnOPCServerBrowser.MoveToRoot()
+		TagCountPub = 0
 		Browser("root")
+		Server.Disconnect()
 		' TagCountPub is incremented before each store, so the names sit at indexes 1 through
-		' TagCountPub.
+		' TagCountPub; they replace any listed before.
+		cmbOPCag.Items.Clear()
+		cmbOPCag2.Items.Clear()
 		For i = 1 To TagCountPub
 			cmbOPCag.Items.Add(TagNamesArrPub2(i))
 			cmbOPCag2.Items.Add(TagNamesArrPub2(i))
 		Next i
-		' The tag list is filled once per page instance, and both combo boxes share it. Later
-		' drop-downs skip the server.
+		' The tag list is filled once per server named in tbOPCServer, and both combo boxes share
+		' it. Later drop-downs skip the server.
 		flgFilledFromBrowser = True
 
 	End Sub
@@ -292,6 +304,15 @@ Friend Class ppBasicsN
 		'keep the values included in the current position, we will need it later
 		BrowsingType = AnOPCServerBrowser.Organization
 		SpecFilter = AnOPCServerBrowser.Filter
+		' Leaves directly at the root sit under no branch and are listed by their own name.
+		If bNodeName = "root" Then
+			AnOPCServerBrowser.ShowLeafs()
+			For Counter = 1 To AnOPCServerBrowser.Count
+				TagCountPub = TagCountPub + 1
+				If TagCountPub > UBound(TagNamesArrPub2) Then ReDim Preserve TagNamesArrPub2(2 * TagCountPub)
+				TagNamesArrPub2(TagCountPub) = AnOPCServerBrowser.Item(Counter)
+			Next Counter
+		End If
 		AnOPCServerBrowser.ShowBranches()
 		Count = AnOPCServerBrowser.Count
 		For Counter = 1 To Count
@@ -309,14 +330,15 @@ Friend Class ppBasicsN
 				Dim ItemName As String = ""
 				' Leaves under the "_System" and "_Hints" branches are not added.
 				If Name <> "_System" And Name <> "_Hints" Then
-					' The prefix is only the parent branch name passed in. For branches A, B, C
-					' and leaf X this gives "A.X" under A, "A.B.X" under B and "B.C.X" under C.
+					' The prefix is the parent's full path passed in. For branches A, B, C and
+					' leaf X this gives "A.X" under A, "A.B.X" under B and "A.B.C.X" under C.
 					If bNodeName <> "root" Then
 						ItemName = bNodeName & "." & Name & "." & CurrentPos
 					Else
 						ItemName = Name & "." & CurrentPos
 					End If
 					TagCountPub = TagCountPub + 1
+					If TagCountPub > UBound(TagNamesArrPub2) Then ReDim Preserve TagNamesArrPub2(2 * TagCountPub)
 					TagNamesArrPub2(TagCountPub) = ItemName
 
 				End If
@@ -328,7 +350,7 @@ Friend Class ppBasicsN
 			If CounterS > 0 Then
 				' Recursion happens only when the current branch has sub-branches, so depth
 				' follows the server tree.
-				Browser(Name)
+				Browser(If(bNodeName <> "root", bNodeName & "." & Name, Name))
 			Else
 			End If
 			' Returns to the parent so the next Item(Counter) is taken from the same branch list
@@ -340,7 +362,7 @@ Friend Class ppBasicsN
 
 	Private Sub SelectItems1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectItems1.Click
 		dlgSelectItem3.ItemID.Text = cmbOPCag.Text
-		dlgSelectItem3.lclOPCserver = m_StateSelector.OPCServer
+		dlgSelectItem3.lclOPCserver = tbOPCServer.Text
 
 		Dim dlgResult As DialogResult = dlgSelectItem3.ShowDialog()
 		If dlgResult = System.Windows.Forms.DialogResult.OK Then
@@ -358,7 +380,7 @@ Friend Class ppBasicsN
 
 	Private Sub SelectItems2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectItems2.Click
 		dlgSelectItem3.ItemID.Text = cmbOPCag2.Text
-		dlgSelectItem3.lclOPCserver = m_StateSelector.OPCServer
+		dlgSelectItem3.lclOPCserver = tbOPCServer.Text
 		Dim dlgResult As DialogResult = dlgSelectItem3.ShowDialog()
 		If dlgResult = System.Windows.Forms.DialogResult.OK Then
 			cmbOPCag2.Text = dlgSelectItem3.ItemID.Text
@@ -425,6 +447,7 @@ Friend Class ppBasicsN
 	Private Sub tbOPCServer_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tbOPCServer.TextChanged
 		'If the component value has changed then set fDirty
 		'so that the property page tells its client that the value has changed
+		flgFilledFromBrowser = False
 		SetDirty()
 
 	End Sub

@@ -67,6 +67,7 @@ Class ppMap
         Name = "ppMap"
         Text = "States Settings"
         Size = New System.Drawing.Size(600, 400)
+        ResumeLayout(False)
 
     End Sub
     ''' <summary>

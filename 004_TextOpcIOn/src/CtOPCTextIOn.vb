@@ -363,7 +363,7 @@ Public Class CtOPCTextIOn
             ItemCountS = 1
             '*****NOTE must have a hard code value for the ClientHandle*
             TransactionID = 1958
-            ItemClientHandles(1) = Group.OPCItems.Item(1).ServerHandle
+            ItemClientHandles(1) = OPC_TagItemOut.ServerHandle
 
             If IsNumeric(DataValue) = True Then
                 ItemServerArray(ItemCountS) = DataValue
@@ -376,9 +376,10 @@ Public Class CtOPCTextIOn
             If Success = False Then
                 Call Group.SyncWrite(ItemCountS, ItemClientHandles, ItemServerArray, ItemServerErrors)
             End If
-            ' errorstr is "" only when the server reports no error for item 1. Exceptions are
-            ' swallowed, leaving errorstr as the caller passed it.
-            If (ItemServerErrors(1) <> 0 Or Success = True) Then
+            ' errorstr is "" only when the server reports no error for item 1. A refused value sends
+            ' nothing and leaves no server errors to read. Exceptions are swallowed, leaving
+            ' errorstr as the caller passed it.
+            If (Success = True OrElse ItemServerErrors(1) <> 0) Then
                 errorstr = "error"
             Else
                 errorstr = ""
@@ -743,8 +744,8 @@ Public Class CtOPCTextIOn
             If DesignMode = False Then
                 If InitCompleted = True Then
                     ' After Load, changing the scale redraws the current value at once, without
-                    ' waiting for the next DataChange.
-                    If OPC_TagItemIn.GetType.Name <> "Boolean" Then
+                    ' waiting for the next DataChange. Boolean values are shown unscaled, as there.
+                    If OPC_TagItemIn IsNot Nothing AndAlso TypeName(OPC_TagItemIn.Value) <> "Boolean" Then
                         If IsNumeric(OPC_TagItemIn.Value) Then
                             Dim v As Double
                             v = (OPC_TagItemIn.Value + m_InputValueOffset) * m_InputValueScale
@@ -769,7 +770,7 @@ Public Class CtOPCTextIOn
             m_InputValueOffset = Value
             If DesignMode = False Then
                 If InitCompleted = True Then
-                    If OPC_TagItemIn.GetType.Name <> "Boolean" Then
+                    If OPC_TagItemIn IsNot Nothing AndAlso TypeName(OPC_TagItemIn.Value) <> "Boolean" Then
                         If IsNumeric(OPC_TagItemIn.Value) Then
                             Dim v As Double
                             v = (OPC_TagItemIn.Value + m_InputValueOffset) * m_InputValueScale
@@ -940,6 +941,7 @@ Public Class CtOPCTextIOn
         AboutForm.ShowDialog()
         ' ShowDialog blocks until the box closes, so Close runs after the user dismisses it.
         AboutForm.Close()
+        AboutForm.Dispose()
         AboutForm = Nothing
     End Sub
 #End Region
@@ -978,7 +980,7 @@ AddGroup_Error:
     Private Sub AddItemNew()
         Try
             ' Client handles "1" and "2" tell input and output apart in DataChange. The input item
-            ' must be added first, because the write routines use group item 1.
+            ' is added first, so it is group item 1.
             OPC_TagItemIn = Group.OPCItems.AddItem(m_InAddress, "1")
 
             ' An empty output address falls back to the input address. It is stored back, so
@@ -1243,8 +1245,16 @@ AddGroup_Error:
 
         ReDim tagarrt(2)
 
-        ' extract only leaf (tag) names
+        ' extract only leaf (tag) names; those at the root keep their own name
 
+        If bNodeName = "root" Then
+            AnOPCServerBrowser.ShowLeafs()
+            For x = 1 To AnOPCServerBrowser.Count
+                TagCountPub = TagCountPub + 1
+                If TagCountPub > UBound(TagNamesArrPub) Then ReDim Preserve TagNamesArrPub(2 * TagCountPub)
+                TagNamesArrPub(TagCountPub) = AnOPCServerBrowser.Item(x)
+            Next x
+        End If
         AnOPCServerBrowser.ShowBranches()
         length = AnOPCServerBrowser.Count
         For i = 1 To length
@@ -1264,16 +1274,16 @@ AddGroup_Error:
                 leafName = AnOPCServerBrowser.Item(x)
                 Dim tagnamex As String
                 If bNodeName <> "root" Then
-                    ' bNodeName is only the immediate parent branch. A leaf Speed under branch
+                    ' bNodeName is the full path of the parent branch. A leaf Speed under branch
                     ' Motor under branch Line1 becomes "Line1.Motor.Speed", and higher branches
-                    ' are not included.
+                    ' come before Line1.
                     tagnamex = bNodeName & "." & tagNam & "." & leafName
                 Else
                     tagnamex = tagNam & "." & leafName
                 End If
                 TagCountPub = TagCountPub + 1
-                ' Names are stored at indexes 1 to MAXTAGS (5000). One more name throws
-                ' IndexOutOfRangeException.
+                ' Names are stored from index 1; the array grows past MAXTAGS (5000) when needed.
+                If TagCountPub > UBound(TagNamesArrPub) Then ReDim Preserve TagNamesArrPub(2 * TagCountPub)
                 TagNamesArrPub(TagCountPub) = tagnamex
             Next x
             AnOPCServerBrowser.ShowBranches()
@@ -1284,7 +1294,7 @@ AddGroup_Error:
 
             If length > 0 Then
 
-                Call Browser(tagNam)
+                Call Browser(If(bNodeName <> "root", bNodeName & "." & tagNam, tagNam))
             Else
             End If
 
@@ -1343,6 +1353,8 @@ AddGroup_Error:
 
         Catch ex As Exception
             System.Windows.Forms.MessageBox.Show(" OPC server  failed with exception: " + ex.Message, "OPCInterface Exception", MessageBoxButtons.OK)
+            ' A server that failed to connect is not kept, so ExitAx has nothing to close.
+            Server = Nothing
         End Try
 
     End Sub
@@ -1376,9 +1388,9 @@ AddGroup_Error:
             ItemCountS = 1
             '*****NOTE must have a hard code value for the ClientHandle*
             TransactionID = 1958
-            ' Item(1) is the first item in the group, which AddItemNew makes the input item. The
-            ' array is 1-based, as OPC Automation expects, and element 0 is unused.
-            ItemClientHandles(1) = Group.OPCItems.Item(1).ServerHandle
+            ' The out item, which AddItemNew makes the in item's twin when OPCioTagNameOut is
+            ' empty. The array is 1-based, as OPC Automation expects, and element 0 is unused.
+            ItemClientHandles(1) = OPC_TagItemOut.ServerHandle
 
             ' Public writes skip scaling, offset and range checks. The value reaches the server
             ' exactly as passed.
@@ -1401,6 +1413,7 @@ AddGroup_Error:
                 Call Group.AsyncWrite(ItemCountS, ItemClientHandles, ItemServerArray, ItemServerErrors, TransactionID, CancelID)
             End If
         Catch ex As Exception
+            System.Windows.Forms.MessageBox.Show("OPC server write failed with exception: " + ex.Message, "OPCInterface Exception", MessageBoxButtons.OK)
         End Try
     End Sub
 
@@ -1471,9 +1484,9 @@ AddGroup_Error:
                 If m_OPCServer = "none" Then
 
                     If System.IO.File.Exists("OPCserverDefaults.txt") Then
-                        ' The file is read relative to the current directory and used as is,
-                        ' including any trailing newline.
-                        lastServer = My.Computer.FileSystem.ReadAllText("OPCserverDefaults.txt")
+                        ' The file is read relative to the current directory, without the spaces
+                        ' or line ends around the name.
+                        lastServer = My.Computer.FileSystem.ReadAllText("OPCserverDefaults.txt").Trim()
 
                         m_OPCServer = lastServer
 
@@ -1486,7 +1499,7 @@ AddGroup_Error:
                 If m_OPCServer = "none" Then
 
                      If System.IO.File.Exists("OPCserverDefaults.txt") Then
-                        lastServer = My.Computer.FileSystem.ReadAllText("OPCserverDefaults.txt")
+                        lastServer = My.Computer.FileSystem.ReadAllText("OPCserverDefaults.txt").Trim()
                         m_OPCServer = lastServer
                     End If
 

@@ -42,6 +42,7 @@ Public Class PropItemEditor
         End If
         ' The change is raised on both branches, OK and Cancel.
         context.OnComponentChanged()
+        frm.Dispose()
 
         Return sTagName
     End Function

@@ -22,6 +22,7 @@ Class SelectedEditor
         ' returned.
         uc.ShowDialog()
         value = uc.fServerName
+        uc.Dispose()
         context.OnComponentChanged()
 
         Return value

@@ -46,8 +46,9 @@ Public Class frmKeyPad2
         InputMin = pInputMin
 
         ' Both limits are inclusive: with limits 0 and 100, "100" is accepted and "100.5" is
-        ' refused. On refusal the form stays open and keypadvalue is left as it was.
-        If (txtValue.Text = "") Or (Val(txtValue.Text) < InputMin) Or (Val(txtValue.Text) > InputMax) Then
+        ' refused. The entry is compared as a Single, like the limits, so a limit such as 0.1
+        ' accepts "0.1". On refusal the form stays open and keypadvalue is left as it was.
+        If (txtValue.Text = "") Or (CSng(Val(txtValue.Text)) < InputMin) Or (CSng(Val(txtValue.Text)) > InputMax) Then
             MsgBox("Enter a Value Between " & InputMin & " and " & InputMax)
         Else
             ' keypadvalue is set only here, just before closing with InputCanceled still False.
@@ -238,8 +239,9 @@ Public Class frmKeyPad2
                 txtValue.Text = Strings.Right(txtValue.Text, TextLen - 1)
             End If
         Else
-            MinusState = True
             txtValue.Text = "-" & txtValue.Text
+            ' A lone "-" is trimmed at once by txtValue_TextChanged, so the state follows the text.
+            MinusState = (Strings.Left(txtValue.Text, 1) = "-")
         End If
         TextLen = Len(txtValue.Text)
         txtValue.SelectionStart = TextLen

@@ -46,8 +46,8 @@ Public Class frmKeyPad2a
         Min = pInputMin
 
         ' Val reads only the leading numeric part of the text, so "12.5" passes and "" is rejected
-        ' before its 0 could pass; both limits are inclusive.
-        If txtValue.Text = "" Or Val(txtValue.Text) < Min Or Val(txtValue.Text) > Max Then
+        ' before its 0 could pass; both limits are inclusive, compared as Single like the limits.
+        If txtValue.Text = "" Or CSng(Val(txtValue.Text)) < Min Or CSng(Val(txtValue.Text)) > Max Then
             Dim MessageStr As String
             MessageStr = "Enter a Value Between " & Min & " and " & Max
             MsgBox(MessageStr)
@@ -59,7 +59,7 @@ Public Class frmKeyPad2a
         ' Off.
         keypadvalue = txtValue.Text
 
-        InputCanceled = False
+        Me.InputCanceled = False
         Me.Close()
     End Sub
 
@@ -237,8 +237,9 @@ Public Class frmKeyPad2a
             End If
 
         Else
-            MinusState = True
             txtValue.Text = "-" + txtValue.Text
+            ' A lone "-" is trimmed at once by txtValue_TextChanged, so the state follows the text.
+            MinusState = (Strings.Left(txtValue.Text, 1) = "-")
         End If
         TextLen = Len(txtValue.Text)
         ' Moves the caret to the end so the next digit is appended.

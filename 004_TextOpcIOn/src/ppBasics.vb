@@ -10,7 +10,7 @@ Friend Class ppBasics
     ' The component whose properties we are editing
     Private m_StateSelector As CtOPCTextIOn
 
-    Dim dlgSelectColor As ColorDialog
+    Dim dlgSelectColor As New ColorDialog
     Dim dlgSelectColor2 As ConnectDlg
     Dim dlgSelectItem3 As AddItem3
     Dim dlgppBasics2 As System.Windows.Forms.Form
@@ -198,7 +198,20 @@ Friend Class ppBasics
     End Sub
 
     ''' <summary>
-    ''' The list is filled only once per page, and only after a browse succeeds, so a failed browse
+    ''' A server typed or picked marks the page dirty and has its own tags listed at the next
+    ''' drop-down.
+    ''' </summary>
+    Private Sub tbOPCServer_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tbOPCServer.TextChanged
+        flgFilledFromBrowser = False
+        SetDirty()
+    End Sub
+
+    Private Sub cmbOPCag_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbOPCag.TextChanged
+        SetDirty()
+    End Sub
+
+    ''' <summary>
+    ''' The list is filled only once per server, and only after a browse succeeds, so a failed browse
     ''' is retried on the next drop-down. SetDirty runs whether or not the fill succeeded.
     ''' </summary>
     Private Sub cmbOPCag_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbOPCag.DropDown
@@ -211,27 +224,30 @@ Friend Class ppBasics
 
     ' add the lil' darlin's to the droplist
     Private Sub FillTagsFromServerBrowser()
-        ' Walks the whole tag tree of the component's stored server and appends each tag to the
+        ' Walks the whole tag tree of the server in tbOPCServer and lists each tag in the
         ' drop-down.
         Dim i As Long
         Dim stat As String
 
         Server = New OPCAutomation.OPCServer
 
-        ' This is the component's saved server, not tbOPCServer.Text, so a server just picked with
-        ' BrowseServers is not used until the page has been saved.
-        If m_StateSelector.OPCServer <> "" Then
+        ' This is tbOPCServer.Text, so a server just picked with BrowseServers is used before the
+        ' page has been saved.
+        If tbOPCServer.Text <> "" Then
 
             Try
 
-                Server.Connect(m_StateSelector.OPCServer, "")
+                Server.Connect(tbOPCServer.Text, "")
                 AnOPCServerBrowser = Nothing
                 AnOPCServerBrowser = Server.CreateBrowser
                 AnOPCServerBrowser.MoveToRoot()
 
-                ' TagCountPub is added to here and is not reset, so the combo gets every entry
-                ' counted so far, starting at index 1.
+                ' TagCountPub starts again, so the combo gets this server's entries, starting at
+                ' index 1, in place of any listed before.
+                TagCountPub = 0
                 Call Browser("root")
+                Server.Disconnect()
+                Me.cmbOPCag.Items.Clear()
 
                 For i = 1 To TagCountPub
                     Me.cmbOPCag.Items.Add(TagNamesArrPub2(i))
@@ -252,8 +268,8 @@ Friend Class ppBasics
 
     End Sub
     ''' <summary>
-    ''' Depth-first walk from the browser's current position. bNodeName is the parent branch name,
-    ''' or the literal "root" at the top level.
+    ''' Depth-first walk from the browser's current position. bNodeName is the parent branch's full
+    ''' path, or the literal "root" at the top level.
     ''' </summary>
     Private Sub Browser(ByRef bNodeName As String)
 
@@ -273,6 +289,15 @@ Friend Class ppBasics
         TagName = Me.AnOPCServerBrowser.Filter
         Debug.Print("the filter is  =" & TagName & vbCrLf)
 
+        ' Leaves directly at the root sit under no branch and are listed by their own name.
+        If bNodeName = "root" Then
+            AnOPCServerBrowser.ShowLeafs()
+            For i = 1 To AnOPCServerBrowser.Count
+                TagCountPub = TagCountPub + 1
+                If TagCountPub > UBound(TagNamesArrPub2) Then ReDim Preserve TagNamesArrPub2(2 * TagCountPub)
+                TagNamesArrPub2(TagCountPub) = AnOPCServerBrowser.Item(i)
+            Next
+        End If
         AnOPCServerBrowser.ShowBranches() 'Pick up branches in ROOT Dir
         ItemCount = AnOPCServerBrowser.Count 'Qty branches in ROOT Dir
         For i = 1 To ItemCount
@@ -311,6 +336,7 @@ Friend Class ppBasics
                     End If
 
                     TagCountPub = TagCountPub + 1
+                    If TagCountPub > UBound(TagNamesArrPub2) Then ReDim Preserve TagNamesArrPub2(2 * TagCountPub)
                     TagNamesArrPub2(TagCountPub) = TagName
 
                 End If
@@ -324,7 +350,7 @@ Friend Class ppBasics
             intLeafCount = AnOPCServerBrowser.Count
             If intLeafCount > 0 Then
                 'recurse
-                Call Browser(CurrentBranch)
+                Call Browser(If(bNodeName <> "root", bNodeName & "." & CurrentBranch, CurrentBranch))
             Else
             End If
 
@@ -335,9 +361,9 @@ Friend Class ppBasics
 
     Private Sub SelectItems1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectItems1.Click
 
-        ' The dialog starts from the tag text currently shown and the component's saved server.
+        ' The dialog starts from the tag text currently shown and the server in tbOPCServer.
         dlgSelectItem3.ItemID.Text = cmbOPCag.Text
-        dlgSelectItem3.lclOPCserver = m_StateSelector.OPCServer
+        dlgSelectItem3.lclOPCserver = tbOPCServer.Text
 
         If dlgSelectItem3.ShowDialog() = Windows.Forms.DialogResult.OK Then
 

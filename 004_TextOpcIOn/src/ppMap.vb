@@ -94,6 +94,7 @@ Public Class ppMap
         ' As on load, the page is marked dirty only when the user confirms with OK.
         If dlgSelectMap.ShowDialog() = DialogResult.OK Then
             lblMapLoaded.Text = "(map)"
+            m_StateSelector.Font = dlgSelectMap.Font
             Me.SetDirty()
         End If
     End Sub
