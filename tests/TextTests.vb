@@ -81,7 +81,8 @@ Public Class TextTests
     ''' <summary>
     ''' Job 13: a click opens the keypad, whose keys edit the entry (the sign key also after a press
     ''' on the empty box); OK refuses a value outside the limits, then writes the entry back through
-    ''' scale and offset; Cancel writes nothing; ReadOnlyIO raises mouseClick2.
+    ''' scale and offset, also one equal to a fractional lower limit; Cancel writes nothing;
+    ''' ReadOnlyIO raises mouseClick2.
     ''' </summary>
     <Fact>
     Public Sub KeypadEntryIsCheckedAndWritten()
@@ -129,6 +130,18 @@ Public Class TextTests
             Click(Text.Text1)
             Assert.Equal("-4", Signed)
             Assert.Equal(6, DeviceValue())
+
+            Text.MinRangeLow = 0.1
+            OnDialog(Function(F) TypeOf F Is frmKeyPad2, Sub(F)
+                                                            Dim Pad As frmKeyPad2 = F
+                                                            For Each Key As Button In {Pad.cmdClear, Pad._cmdButton_0, Pad.cmdDecimal, Pad._cmdButton_1, Pad.cmdOk}
+                                                                Key.PerformClick()
+                                                            Next
+                                                        End Sub)
+            Dim Refusal As Timer = OnDialog(Function(F) F.GetType().Name = "MessageBoxForm", Sub(F) F.Close())
+            Click(Text.Text1)
+            Refusal.Stop()
+            Assert.Equal(-2, DeviceValue())
 
             Dim Clicked As Boolean
             AddHandler Text.mouseClick2, Sub() Clicked = True

@@ -15,10 +15,13 @@ Friend Class AddItem3
             MsgBox(Server.GetErrorString(ex.ErrorCode), MsgBoxStyle.OkOnly, "OPC Server")
             Exit Sub
         End Try
-        Dim Browser As OPCAutomation.OPCBrowser = Server.CreateBrowser()
-        Browser.MoveToRoot()
-        ListTags(Browser)
-        Server.Disconnect()
+        Try
+            Dim Browser As OPCAutomation.OPCBrowser = Server.CreateBrowser()
+            Browser.MoveToRoot()
+            ListTags(Browser)
+        Finally
+            Server.Disconnect()
+        End Try
     End Sub
 
     ''' <summary>

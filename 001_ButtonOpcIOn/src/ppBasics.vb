@@ -393,21 +393,24 @@ Friend Class ppBasics
             MsgBox(Server.GetErrorString(ex.ErrorCode), MsgBoxStyle.OkOnly, "OPC Server")
             Exit Sub
         End Try
-        AnOPCServerBrowser = Nothing
-        ' Replaces any browser left from an earlier call. Browser() below moves this object's
-        ' position and depends on it.
-        AnOPCServerBrowser = Server.CreateBrowser
-
         Dim ItemIDN As Long
-        AnOPCServerBrowser.MoveToRoot()
-        ' "root" is a marker meaning top level, so a real branch named "root" is treated the same
-        ' way.
-        ' The list is built afresh from index 1, because TagCountPub is incremented before each
-        ' store.
-        TagCountPub = 0
-        cmbOPCag.Items.Clear()
-        Browser("root")
-        Server.Disconnect()
+        Try
+            AnOPCServerBrowser = Nothing
+            ' Replaces any browser left from an earlier call. Browser() below moves this object's
+            ' position and depends on it.
+            AnOPCServerBrowser = Server.CreateBrowser
+
+            AnOPCServerBrowser.MoveToRoot()
+            ' "root" is a marker meaning top level, so a real branch named "root" is treated the same
+            ' way.
+            ' The list is built afresh from index 1, because TagCountPub is incremented before each
+            ' store.
+            TagCountPub = 0
+            cmbOPCag.Items.Clear()
+            Browser("root")
+        Finally
+            Server.Disconnect()
+        End Try
         For ItemIDN = 1 To TagCountPub
             cmbOPCag.Items.Add(TagNamesArrPub2(CInt(ItemIDN)))
         Next ItemIDN

@@ -61,16 +61,19 @@ Friend Class ppBasics3
             Exit Sub
         End Try
 
-        'Create a browser object
-        AnOPCServerBrowser = Nothing
-        AnOPCServerBrowser = Server.CreateBrowser
-        AnOPCServerBrowser.MoveToRoot()
+        Try
+            'Create a browser object
+            AnOPCServerBrowser = Nothing
+            AnOPCServerBrowser = Server.CreateBrowser
+            AnOPCServerBrowser.MoveToRoot()
 
-        'Recurse through the dataset, listing the tags afresh from index 1
-        Module1.TagCountPub = 0
-        Me.cmbOPCag.Items.Clear()
-        Call Browser("root")
-        Server.Disconnect()
+            'Recurse through the dataset, listing the tags afresh from index 1
+            Module1.TagCountPub = 0
+            Me.cmbOPCag.Items.Clear()
+            Call Browser("root")
+        Finally
+            Server.Disconnect()
+        End Try
 
         Dim i As Long
         For i = 1 To TagCountPub

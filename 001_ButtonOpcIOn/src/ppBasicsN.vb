@@ -145,15 +145,18 @@ Partial Class ppBasicsN
             MsgBox(Server.GetErrorString(ex.ErrorCode), MsgBoxStyle.OkOnly, "OPC Server")
             Exit Sub
         End Try
-        AnOPCServerBrowser = Nothing
-        AnOPCServerBrowser = Server.CreateBrowser()
-        AnOPCServerBrowser.MoveToRoot()
-        ' Browser increments TagCountPub before storing, so names sit at indexes 1 to TagCountPub
-        ' of a list built afresh.
-        TagCountPub = 0
-        cmbOPCag.Items.Clear()
-        Browser("root")
-        Server.Disconnect()
+        Try
+            AnOPCServerBrowser = Nothing
+            AnOPCServerBrowser = Server.CreateBrowser()
+            AnOPCServerBrowser.MoveToRoot()
+            ' Browser increments TagCountPub before storing, so names sit at indexes 1 to TagCountPub
+            ' of a list built afresh.
+            TagCountPub = 0
+            cmbOPCag.Items.Clear()
+            Browser("root")
+        Finally
+            Server.Disconnect()
+        End Try
         For lCount = 1 To TagCountPub
             cmbOPCag.Items.Add(TagNamesArrPub2(CInt(lCount)))
         Next lCount

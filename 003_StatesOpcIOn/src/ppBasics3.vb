@@ -142,13 +142,16 @@ Friend Class ppBasics3
             MsgBox(Server.GetErrorString(ex.ErrorCode), MsgBoxStyle.OkOnly, "OPC Server")
             Exit Sub
         End Try
-        '*********Get the server browser object********************
-        AnOPCServerBrowser = Nothing
-        AnOPCServerBrowser = Server.CreateBrowser
-        AnOPCServerBrowser.MoveToRoot()
-        TagCountPub = 0
-        Browser("root")
-        Server.Disconnect()
+        Try
+            '*********Get the server browser object********************
+            AnOPCServerBrowser = Nothing
+            AnOPCServerBrowser = Server.CreateBrowser
+            AnOPCServerBrowser.MoveToRoot()
+            TagCountPub = 0
+            Browser("root")
+        Finally
+            Server.Disconnect()
+        End Try
         ' Add all tags to the combo, in place of any listed before.
         cmbOPCag.Items.Clear()
         cmbOPCag2.Items.Clear()

@@ -266,13 +266,16 @@ Friend Class ppBasicsN
 			MsgBox(Server.GetErrorString(ex.ErrorCode), MsgBoxStyle.OkOnly, "OPC Server")
 			Exit Sub
 		End Try
-		AnOPCServerBrowser = Nothing
-		AnOPCServerBrowser = Server.CreateBrowser
-		'fills comboboxes with tags using OPCServerBrowser
-		AnOPCServerBrowser.MoveToRoot()
-		TagCountPub = 0
-		Browser("root")
-		Server.Disconnect()
+		Try
+			AnOPCServerBrowser = Nothing
+			AnOPCServerBrowser = Server.CreateBrowser
+			'fills comboboxes with tags using OPCServerBrowser
+			AnOPCServerBrowser.MoveToRoot()
+			TagCountPub = 0
+			Browser("root")
+		Finally
+			Server.Disconnect()
+		End Try
 		' TagCountPub is incremented before each store, so the names sit at indexes 1 through
 		' TagCountPub; they replace any listed before.
 		cmbOPCag.Items.Clear()

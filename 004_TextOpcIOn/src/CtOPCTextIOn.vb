@@ -426,13 +426,14 @@ Public Class CtOPCTextIOn
                 End If
 
                 ' The range check uses the entered text, before the inverse scaling, so
-                ' MinRangeLow and MaxRangeHigh are in display units, not raw server units.
-                If WriteIOValue > m_MaxRangeHigh Then
+                ' MinRangeLow and MaxRangeHigh are in display units, not raw server units. The
+                ' entry is compared as a Single, like the limits, so a limit such as 0.1 accepts 0.1.
+                If CSng(WriteIOValue) > m_MaxRangeHigh Then
                     MsgBox("Edit value is higher than MaxRangeHigh property, reenter", MsgBoxStyle.OkOnly, "Edit Error")
                     Success = True
                 End If
 
-                If WriteIOValue < m_MinRangeLow Then
+                If CSng(WriteIOValue) < m_MinRangeLow Then
                     MsgBox("Edit value is lower than MinRangeLow property, reenter", MsgBoxStyle.OkOnly, "Edit Error")
                     Success = True
                 End If

@@ -238,15 +238,18 @@ Friend Class ppBasics
             Try
 
                 Server.Connect(tbOPCServer.Text, "")
-                AnOPCServerBrowser = Nothing
-                AnOPCServerBrowser = Server.CreateBrowser
-                AnOPCServerBrowser.MoveToRoot()
+                Try
+                    AnOPCServerBrowser = Nothing
+                    AnOPCServerBrowser = Server.CreateBrowser
+                    AnOPCServerBrowser.MoveToRoot()
 
-                ' TagCountPub starts again, so the combo gets this server's entries, starting at
-                ' index 1, in place of any listed before.
-                TagCountPub = 0
-                Call Browser("root")
-                Server.Disconnect()
+                    ' TagCountPub starts again, so the combo gets this server's entries, starting at
+                    ' index 1, in place of any listed before.
+                    TagCountPub = 0
+                    Call Browser("root")
+                Finally
+                    Server.Disconnect()
+                End Try
                 Me.cmbOPCag.Items.Clear()
 
                 For i = 1 To TagCountPub
