@@ -144,14 +144,14 @@ Public Class DesignTests
             Assert.Equal(Server, Dialog.tbOPCServer.Text)
             Dim Failure As Func(Of String) = OnMessageBox()
             Dialog.tbOPCServer.Text = "No.Such.Server"
-            Raise(Dialog.cmbOPCag, "DropDown", EventArgs.Empty)
+            Raise(Dialog.cmbOPCTag, "DropDown", EventArgs.Empty)
             Assert.StartsWith("Class not registered", Failure())
         End Using
         For Each Round As Integer In {1, 2}
             Using Dialog As New ButtonOpcIOn.ppBasics3 With {.m_StateSelector = New ButtonOpcIOn.OPCButtonIOn With {.OPCServer = "Simulation.Server.1"}}
                 Dialog.Show()
-                Raise(Dialog.cmbOPCag, "DropDown", EventArgs.Empty)
-                Assert.Equal({"Heartbeat", "Random.Int4", "Bucket.Real8", "Plant.Line1.Motor.Speed"}, Dialog.cmbOPCag.Items.Cast(Of String)())
+                Raise(Dialog.cmbOPCTag, "DropDown", EventArgs.Empty)
+                Assert.Equal({"Heartbeat", "Random.Int4", "Bucket.Real8", "Plant.Line1.Motor.Speed"}, Dialog.cmbOPCTag.Items.Cast(Of String)())
             End Using
         Next
 

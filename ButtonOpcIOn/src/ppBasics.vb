@@ -44,7 +44,7 @@ Friend Class ppBasics
     Friend WithEvents OK_Button As System.Windows.Forms.Button
     Friend WithEvents Cancel_Button As System.Windows.Forms.Button
     Friend WithEvents tbOPCTag As System.Windows.Forms.TextBox
-    Friend WithEvents cmbOPCag As System.Windows.Forms.ComboBox
+    Friend WithEvents cmbOPCTag As System.Windows.Forms.ComboBox
     Friend WithEvents SelectItems1 As System.Windows.Forms.Button
     Friend WithEvents txtOPCitems As System.Windows.Forms.TextBox
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
@@ -66,7 +66,7 @@ Friend Class ppBasics
     Private Server As OPCServer
     Public Sub New()
         Me.TableLayoutPanel1 = New System.Windows.Forms.TableLayoutPanel
-        Me.cmbOPCag = New System.Windows.Forms.ComboBox
+        Me.cmbOPCTag = New System.Windows.Forms.ComboBox
         Me.SelectItems1 = New System.Windows.Forms.Button
         Me.GroupBox1 = New System.Windows.Forms.GroupBox
         Me.tbOPCServer = New System.Windows.Forms.TextBox
@@ -89,13 +89,13 @@ Friend Class ppBasics
         Me.GroupBox1.SuspendLayout()
         Me.SuspendLayout()
         '
-        'cmbOPCag
+        'cmbOPCTag
         '
-        Me.cmbOPCag.FormattingEnabled = True
-        Me.cmbOPCag.Location = New System.Drawing.Point(10, 137)
-        Me.cmbOPCag.Name = "cmbOPCag"
-        Me.cmbOPCag.Size = New System.Drawing.Size(373, 21)
-        Me.cmbOPCag.TabIndex = 2
+        Me.cmbOPCTag.FormattingEnabled = True
+        Me.cmbOPCTag.Location = New System.Drawing.Point(10, 137)
+        Me.cmbOPCTag.Name = "cmbOPCTag"
+        Me.cmbOPCTag.Size = New System.Drawing.Size(373, 21)
+        Me.cmbOPCTag.TabIndex = 2
         '
         'SelectItems1
         '
@@ -290,7 +290,7 @@ Friend Class ppBasics
         CType(Me.PictureBox2, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.Controls.Add(Me.GroupBox1)
         Me.Controls.Add(Me.SelectItems1)
-        Me.Controls.Add(Me.cmbOPCag)
+        Me.Controls.Add(Me.cmbOPCTag)
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.PictureBox2, System.ComponentModel.ISupportInitialize).EndInit()
         Me.Name = "ppBasics2"
@@ -315,7 +315,7 @@ Friend Class ppBasics
 
         tbOPCServer.Text = m_StateSelector.OPCServer
         ' The tag name is stored in OutAddress and shown in the combo box's free text.
-        cmbOPCag.Text = m_StateSelector.OutAddress
+        cmbOPCTag.Text = m_StateSelector.OutAddress
         txtCaption.Text = m_StateSelector.Caption
         txtOutValuePressed.Text = m_StateSelector.OutValuePressed
         txtOutValueReleased.Text = m_StateSelector.OutValueReleased
@@ -329,7 +329,7 @@ Friend Class ppBasics
     ''' </summary>
     Protected Overrides Sub SaveComponent()
         m_StateSelector.OPCServer = tbOPCServer.Text
-        m_StateSelector.OutAddress = cmbOPCag.Text
+        m_StateSelector.OutAddress = cmbOPCTag.Text
         m_StateSelector.Caption = txtCaption.Text
         m_StateSelector.OutValuePressed = txtOutValuePressed.Text
         m_StateSelector.OutValueReleased = txtOutValueReleased.Text
@@ -368,10 +368,10 @@ Friend Class ppBasics
 
     End Sub
 
-    Private Sub cmbOPCag_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbOPCag.Click
+    Private Sub cmbOPCTag_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbOPCTag.Click
     End Sub
 
-    Private Sub cmbOPCag_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbOPCag.DropDown
+    Private Sub cmbOPCTag_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbOPCTag.DropDown
         ' If connecting or browsing throws, the flag stays False and the next dropdown tries
         ' again.
         If Not flgFilledFromBrowser Then
@@ -406,13 +406,13 @@ Friend Class ppBasics
             ' The list is built afresh from index 1, because TagCountPub is incremented before each
             ' store.
             TagCountPub = 0
-            cmbOPCag.Items.Clear()
+            cmbOPCTag.Items.Clear()
             Browser("root")
         Finally
             Server.Disconnect()
         End Try
         For ItemIDN = 1 To TagCountPub
-            cmbOPCag.Items.Add(TagNamesArrPub2(CInt(ItemIDN)))
+            cmbOPCTag.Items.Add(TagNamesArrPub2(CInt(ItemIDN)))
         Next ItemIDN
         flgFilledFromBrowser = True
     End Sub
@@ -495,16 +495,16 @@ Friend Class ppBasics
     ''' Opens the item picker, seeded with the current tag text.
     ''' </summary>
     Private Sub SelectItems1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SelectItems1.Click
-        dlgSelectItem3.ItemID.Text = cmbOPCag.Text
+        dlgSelectItem3.ItemID.Text = cmbOPCTag.Text
         ' The picker gets the server in tbOPCServer, saved or not.
         dlgSelectItem3.lclOPCserver = tbOPCServer.Text
         If dlgSelectItem3.ShowDialog() = DialogResult.OK Then
-            cmbOPCag.Text = dlgSelectItem3.ItemID.Text
+            cmbOPCTag.Text = dlgSelectItem3.ItemID.Text
             SetDirty()
         Else
             ' On cancel the combo goes back to the saved OutAddress, so tag text typed but not yet
             ' saved is lost.
-            cmbOPCag.Text = m_StateSelector.OutAddress
+            cmbOPCTag.Text = m_StateSelector.OutAddress
         End If
     End Sub
 
@@ -527,7 +527,7 @@ Friend Class ppBasics
         SetDirty()
     End Sub
 
-    Private Sub cmbOPCag_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbOPCag.TextChanged
+    Private Sub cmbOPCTag_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbOPCTag.TextChanged
         SetDirty()
     End Sub
 

@@ -23,7 +23,7 @@ Partial Class ppBasics2
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.tbOPCTag = New System.Windows.Forms.TextBox()
-        Me.cmbOPCag = New System.Windows.Forms.ComboBox()
+        Me.cmbOPCTag = New System.Windows.Forms.ComboBox()
         Me.SelectItems1 = New System.Windows.Forms.Button()
         Me.txtOPCitems = New System.Windows.Forms.TextBox()
         Me.GroupBox1 = New System.Windows.Forms.GroupBox()
@@ -52,13 +52,13 @@ Partial Class ppBasics2
         Me.tbOPCTag.Size = New System.Drawing.Size(37, 20)
         Me.tbOPCTag.TabIndex = 1
         '
-        'cmbOPCag
+        'cmbOPCTag
         '
-        Me.cmbOPCag.FormattingEnabled = True
-        Me.cmbOPCag.Location = New System.Drawing.Point(10, 137)
-        Me.cmbOPCag.Name = "cmbOPCag"
-        Me.cmbOPCag.Size = New System.Drawing.Size(373, 21)
-        Me.cmbOPCag.TabIndex = 2
+        Me.cmbOPCTag.FormattingEnabled = True
+        Me.cmbOPCTag.Location = New System.Drawing.Point(10, 137)
+        Me.cmbOPCTag.Name = "cmbOPCTag"
+        Me.cmbOPCTag.Size = New System.Drawing.Size(373, 21)
+        Me.cmbOPCTag.TabIndex = 2
         '
         'SelectItems1
         '
@@ -233,7 +233,7 @@ Partial Class ppBasics2
         Me.Controls.Add(Me.GroupBox1)
         Me.Controls.Add(Me.txtOPCitems)
         Me.Controls.Add(Me.SelectItems1)
-        Me.Controls.Add(Me.cmbOPCag)
+        Me.Controls.Add(Me.cmbOPCTag)
         Me.Controls.Add(Me.tbOPCTag)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
@@ -249,7 +249,7 @@ Partial Class ppBasics2
 
     End Sub
     Friend WithEvents tbOPCTag As System.Windows.Forms.TextBox
-    Friend WithEvents cmbOPCag As System.Windows.Forms.ComboBox
+    Friend WithEvents cmbOPCTag As System.Windows.Forms.ComboBox
     Friend WithEvents SelectItems1 As System.Windows.Forms.Button
     Friend WithEvents txtOPCitems As System.Windows.Forms.TextBox
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox

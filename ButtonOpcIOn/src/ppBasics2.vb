@@ -20,7 +20,7 @@ Public Class ppBasics2
 
     End Sub
 
-    Private Sub cmbOPCag_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbOPCag.SelectedIndexChanged
+    Private Sub cmbOPCTag_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbOPCTag.SelectedIndexChanged
 
     End Sub
 

@@ -44,7 +44,7 @@ Friend Class ppBasics3
         End If
     End Sub
 
-    Private Sub cmbOPCag_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbOPCag.DropDown
+    Private Sub cmbOPCTag_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbOPCTag.DropDown
         If (flgFilledFromBrowser = False) Then
             Call FillTagsFromServerBrowser()
         End If
@@ -69,7 +69,7 @@ Friend Class ppBasics3
 
             'Recurse through the dataset, listing the tags afresh from index 1
             Module1.TagCountPub = 0
-            Me.cmbOPCag.Items.Clear()
+            Me.cmbOPCTag.Items.Clear()
             Call Browser("root")
         Finally
             Server.Disconnect()
@@ -77,7 +77,7 @@ Friend Class ppBasics3
 
         Dim i As Long
         For i = 1 To TagCountPub
-            Me.cmbOPCag.Items.Add(TagNamesArrPub2(i))
+            Me.cmbOPCTag.Items.Add(TagNamesArrPub2(i))
         Next
         ' The flag is set only after a full fill. If Connect or browsing fails, the next
         ' drop-down tries again, and so does one after the server text changes.
@@ -171,12 +171,12 @@ Friend Class ppBasics3
 
     Private Sub SelectItems1_Click(ByVal sender As System.Object, _
                    ByVal e As System.EventArgs) Handles SelectItems1.Click
-        dlgSelectItem3.ItemID.Text = cmbOPCag.Text
+        dlgSelectItem3.ItemID.Text = cmbOPCTag.Text
         ' The item dialog gets the server in tbOPCServer, saved or not.
         dlgSelectItem3.lclOPCserver = tbOPCServer.Text
         If dlgSelectItem3.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' The combo text is replaced only when the dialog returns OK.
-            cmbOPCag.Text = dlgSelectItem3.ItemID.Text
+            cmbOPCTag.Text = dlgSelectItem3.ItemID.Text
         Else
 
         End If
@@ -193,7 +193,7 @@ Friend Class ppBasics3
     End Sub
     Private Sub SelectItems2_Click(ByVal sender As System.Object, _
                                   ByVal e As System.EventArgs)
-        dlgSelectItem3.ItemID.Text = Me.cmbOPCag.Text
+        dlgSelectItem3.ItemID.Text = Me.cmbOPCTag.Text
         dlgSelectItem3.lclOPCserver = tbOPCServer.Text
         If dlgSelectItem3.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
@@ -204,11 +204,11 @@ Friend Class ppBasics3
     Private Sub Button3_Click(ByVal sender As Object, ByVal e As System.EventArgs)
     End Sub
 
-    Private Sub cmbOPCag_SelectedIndexChanged(ByVal sender As Object, _
-                      ByVal e As System.EventArgs) Handles cmbOPCag.SelectedIndexChanged
+    Private Sub cmbOPCTag_SelectedIndexChanged(ByVal sender As Object, _
+                      ByVal e As System.EventArgs) Handles cmbOPCTag.SelectedIndexChanged
 
     End Sub
-    Private Sub cmbOPCag2_DropDown(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmbOPCTag2_DropDown(ByVal sender As Object, ByVal e As System.EventArgs)
         If (flgFilledFromBrowser = False) Then
             Call FillTagsFromServerBrowser()
         End If

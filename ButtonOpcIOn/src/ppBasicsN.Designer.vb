@@ -25,7 +25,7 @@ Partial Class ppBasicsN
     Friend WithEvents OK_Button As System.Windows.Forms.Button
     Friend WithEvents Cancel_Button As System.Windows.Forms.Button
     Friend WithEvents tbOPCTag As System.Windows.Forms.TextBox
-    Friend WithEvents cmbOPCag As System.Windows.Forms.ComboBox
+    Friend WithEvents cmbOPCTag As System.Windows.Forms.ComboBox
     Friend WithEvents SelectItems1 As System.Windows.Forms.Button
     Friend WithEvents txtOPCitems As System.Windows.Forms.TextBox
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
@@ -61,7 +61,7 @@ Partial Class ppBasicsN
         Me.Label3 = New System.Windows.Forms.Label()
         Me.Label4 = New System.Windows.Forms.Label()
         Me.GroupBox2 = New System.Windows.Forms.GroupBox()
-        Me.cmbOPCag = New System.Windows.Forms.ComboBox()
+        Me.cmbOPCTag = New System.Windows.Forms.ComboBox()
         Me.txtIOScanRate = New System.Windows.Forms.TextBox()
         Me.Label5 = New System.Windows.Forms.Label()
         Me.GroupBox4 = New System.Windows.Forms.GroupBox()
@@ -193,7 +193,7 @@ Partial Class ppBasicsN
         '
         'GroupBox2
         '
-        Me.GroupBox2.Controls.Add(Me.cmbOPCag)
+        Me.GroupBox2.Controls.Add(Me.cmbOPCTag)
         Me.GroupBox2.Controls.Add(Me.SelectItems1)
         Me.GroupBox2.Location = New System.Drawing.Point(311, 6)
         Me.GroupBox2.Name = "GroupBox2"
@@ -202,13 +202,13 @@ Partial Class ppBasicsN
         Me.GroupBox2.TabStop = False
         Me.GroupBox2.Text = "OPC Tag Button Out"
         '
-        'cmbOPCag
+        'cmbOPCTag
         '
-        Me.cmbOPCag.FormattingEnabled = True
-        Me.cmbOPCag.Location = New System.Drawing.Point(2, 43)
-        Me.cmbOPCag.Name = "cmbOPCag"
-        Me.cmbOPCag.Size = New System.Drawing.Size(371, 21)
-        Me.cmbOPCag.TabIndex = 3
+        Me.cmbOPCTag.FormattingEnabled = True
+        Me.cmbOPCTag.Location = New System.Drawing.Point(2, 43)
+        Me.cmbOPCTag.Name = "cmbOPCTag"
+        Me.cmbOPCTag.Size = New System.Drawing.Size(371, 21)
+        Me.cmbOPCTag.TabIndex = 3
         '
         'txtIOScanRate
         '

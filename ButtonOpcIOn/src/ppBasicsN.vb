@@ -47,7 +47,7 @@ Partial Class ppBasicsN
 
         ' Each control loaded here is written back in SaveComponent. Keep both lists in step.
         tbOPCServer.Text = m_StateSelector.OPCServer
-        cmbOPCag.Text = m_StateSelector.OutAddress
+        cmbOPCTag.Text = m_StateSelector.OutAddress
         txtCaption.Text = m_StateSelector.Caption
         txtOutValuePressed.Text = m_StateSelector.OutValuePressed
         txtOutValueReleased.Text = m_StateSelector.OutValueReleased
@@ -70,7 +70,7 @@ Partial Class ppBasicsN
         'Add code to update the component
 
         m_StateSelector.OPCServer = tbOPCServer.Text
-        m_StateSelector.OutAddress = cmbOPCag.Text
+        m_StateSelector.OutAddress = cmbOPCTag.Text
         m_StateSelector.Caption = txtCaption.Text
         m_StateSelector.OutValuePressed = txtOutValuePressed.Text
         m_StateSelector.OutValueReleased = txtOutValueReleased.Text
@@ -120,12 +120,12 @@ Partial Class ppBasicsN
         End If
     End Sub
 
-    Private Sub cmbOPCag_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbOPCag.Click
+    Private Sub cmbOPCTag_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbOPCTag.Click
     End Sub
     ''' <summary>
     ''' The page is marked dirty on the first drop-down even if no tag is then picked.
     ''' </summary>
-    Private Sub cmbOPCag_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbOPCag.DropDown
+    Private Sub cmbOPCTag_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbOPCTag.DropDown
         If flgFilledFromBrowser = False Then
             FillTagsFromServerBrowser()
             SetDirty()
@@ -152,13 +152,13 @@ Partial Class ppBasicsN
             ' Browser increments TagCountPub before storing, so names sit at indexes 1 to TagCountPub
             ' of a list built afresh.
             TagCountPub = 0
-            cmbOPCag.Items.Clear()
+            cmbOPCTag.Items.Clear()
             Browser("root")
         Finally
             Server.Disconnect()
         End Try
         For lCount = 1 To TagCountPub
-            cmbOPCag.Items.Add(TagNamesArrPub2(CInt(lCount)))
+            cmbOPCTag.Items.Add(TagNamesArrPub2(CInt(lCount)))
         Next lCount
         ' Later drop-downs skip the browse until the server in tbOPCServer changes.
         flgFilledFromBrowser = True
@@ -235,15 +235,15 @@ Partial Class ppBasicsN
     End Sub
 
     Private Sub SelectItems1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectItems1.Click
-        dlgSelectItem3.ItemID.Text = cmbOPCag.Text
+        dlgSelectItem3.ItemID.Text = cmbOPCTag.Text
         dlgSelectItem3.lclOPCserver = tbOPCServer.Text
         If dlgSelectItem3.ShowDialog = Windows.Forms.DialogResult.OK Then
-            cmbOPCag.Text = dlgSelectItem3.ItemID.Text
+            cmbOPCTag.Text = dlgSelectItem3.ItemID.Text
             SetDirty()
         Else
             ' On cancel, the combo goes back to the stored address, and text typed since the last
             ' apply is lost.
-            cmbOPCag.Text = m_StateSelector.OutAddress
+            cmbOPCTag.Text = m_StateSelector.OutAddress
         End If
     End Sub
 
@@ -279,7 +279,7 @@ Partial Class ppBasicsN
         SetDirty()
     End Sub
 
-    Private Sub cmbOPCag_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbOPCag.SelectedIndexChanged
+    Private Sub cmbOPCTag_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbOPCTag.SelectedIndexChanged
         SetDirty()
     End Sub
 
@@ -288,7 +288,7 @@ Partial Class ppBasicsN
         SetDirty()
     End Sub
 
-    Private Sub cmbOPCag_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbOPCag.Enter
+    Private Sub cmbOPCTag_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbOPCTag.Enter
         SetDirty()
     End Sub
 
