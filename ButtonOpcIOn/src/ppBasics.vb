@@ -59,7 +59,7 @@ Friend Class ppBasics
     Private lblDeselectedColor As System.Windows.Forms.Label
     Private lblLineStyle As System.Windows.Forms.Label
     Private dlgSelectColor As New System.Windows.Forms.ColorDialog
-    Private dlgSelectColor2 As ConnectDlg
+    Private dlgSelectServer As ConnectDlg
     Private dlgSelectItem3 As AddItem3
     Private dlgppBasics2 As System.Windows.Forms.Form
     Private AnOPCServerBrowser As OPCBrowser
@@ -301,7 +301,7 @@ Friend Class ppBasics
         Me.PerformLayout()
         ' Both dialogs are created once and reused. Values such as fServerName carry over from one
         ' opening to the next.
-        dlgSelectColor2 = New ConnectDlg
+        dlgSelectServer = New ConnectDlg
         dlgSelectItem3 = New AddItem3
         ' These assignments come after the designer block and replace the Name and Text it set.
         Me.Name = "ppBasics"
@@ -361,8 +361,8 @@ Friend Class ppBasics
 
     Private Sub BrowseServers_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BrowseServers.Click
         ' Only a server that the dialog connected to with OK replaces the one in the box.
-        If dlgSelectColor2.ShowDialog() = DialogResult.OK Then
-            tbOPCServer.Text = dlgSelectColor2.fServerName
+        If dlgSelectServer.ShowDialog() = DialogResult.OK Then
+            tbOPCServer.Text = dlgSelectServer.fServerName
             SetDirty()
         End If
 

@@ -2,7 +2,7 @@ Imports OPCAutomation
 Friend Class ppBasics3
     Inherits System.Windows.Forms.Form
 
-    Dim dlgSelectColor2 As ConnectDlg
+    Dim dlgSelectServer As ConnectDlg
     Dim dlgSelectItem3 As AddItem3
 
     Dim AnOPCServerBrowser As OPCBrowser
@@ -23,7 +23,7 @@ Friend Class ppBasics3
     Private Sub StatesProps_Load(ByVal sender As Object, _
                   ByVal e As System.EventArgs) Handles MyBase.Load
         Dim i As Short
-        dlgSelectColor2 = New ConnectDlg
+        dlgSelectServer = New ConnectDlg
         dlgSelectItem3 = New AddItem3
         ' following code executed when the form is loaded 
         tbOPCServer.Text = m_StateSelector.OPCServer
@@ -39,8 +39,8 @@ Friend Class ppBasics3
     Private Sub BrowseServers_Click(ByVal sender As System.Object, _
                    ByVal e As System.EventArgs) Handles BrowseServers.Click
         ' Only a server that the dialog connected to with OK replaces the one in the text box.
-        If dlgSelectColor2.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            tbOPCServer.Text = dlgSelectColor2.fServerName
+        If dlgSelectServer.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            tbOPCServer.Text = dlgSelectServer.fServerName
         End If
     End Sub
 

@@ -24,7 +24,7 @@ Partial Class ppBasicsN
         InitializeComponent()
 
         ' These dialogs are created once and reused, so they keep their state between clicks.
-        dlgSelectColor2 = New ConnectDlg
+        dlgSelectServer = New ConnectDlg
         dlgSelectItem3 = New AddItem3
 
         'Add any initialization after the InitializeComponent() call.
@@ -86,7 +86,7 @@ Partial Class ppBasicsN
 
     End Sub
     Dim dlgSelectColor As New ColorDialog
-    Dim dlgSelectColor2 As ConnectDlg
+    Dim dlgSelectServer As ConnectDlg
     Dim dlgSelectItem3 As AddItem3
     Dim dlgppBasics2 As Form
 
@@ -114,8 +114,8 @@ Partial Class ppBasicsN
 
     Private Sub BrowseServers_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BrowseServers.Click
         ' Only a server that the dialog connected to with OK replaces the one in the box.
-        If dlgSelectColor2.ShowDialog() = DialogResult.OK Then
-            tbOPCServer.Text = dlgSelectColor2.fServerName
+        If dlgSelectServer.ShowDialog() = DialogResult.OK Then
+            tbOPCServer.Text = dlgSelectServer.fServerName
             SetDirty()
         End If
     End Sub
