@@ -277,7 +277,7 @@ Partial Public Class OPCButtonIOn
 
     End Sub
 
-    Private Sub OPCButtonIOEx_Resize(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Resize
+    Private Sub OPCButtonIOn_Resize(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Resize
         ' The button is kept one pixel smaller than the control so the control's own BackColor,
         ' exposed as BorderColor, shows along its edges.
         Command1.Width = Me.Width - 1
@@ -1197,7 +1197,7 @@ ErrHandler:
         ExitAx()
     End Sub
 
-    Private Sub OPCButtonIOEx_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub OPCButtonIOn_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The connection is made on Load, so properties such as OPCServer, OutAddress and
         ' IOScanRateMilliSec must be set before the control loads to take effect.
         LoadOPC()

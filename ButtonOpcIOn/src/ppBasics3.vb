@@ -11,7 +11,7 @@ Friend Class ppBasics3
 
     Friend m_StateSelector As OPCButtonIOn
 
-    Private Sub StatesProps_Activated(ByVal sender As Object, _
+    Private Sub ppBasics3_Activated(ByVal sender As Object, _
                   ByVal e As System.EventArgs) Handles Me.Activated
 
     End Sub
@@ -20,7 +20,7 @@ Friend Class ppBasics3
     ''' m_StateSelector must be assigned before the form loads. Otherwise these reads throw a
     ''' NullReferenceException.
     ''' </summary>
-    Private Sub StatesProps_Load(ByVal sender As Object, _
+    Private Sub ppBasics3_Load(ByVal sender As Object, _
                   ByVal e As System.EventArgs) Handles MyBase.Load
         Dim i As Short
         dlgSelectServer = New ConnectDlg
