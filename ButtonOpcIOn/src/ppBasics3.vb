@@ -114,8 +114,8 @@ Friend Class ppBasics3
         Dim branchCount As Integer = AnOPCServerBrowser.Count
 
         ' ShowBranches is called again on each pass because ShowLeafs below replaces the browser's
-        ' list, so Item(i) must be read from a fresh branch list. The count was captured once at
-        ' 442.
+        ' list, so Item(i) must be read from a fresh branch list. The count was captured once
+        ' before the loop.
         For i As Integer = 1 To branchCount
             Call AnOPCServerBrowser.ShowBranches()
             bFlatNodename = AnOPCServerBrowser.Item(i)
@@ -143,7 +143,7 @@ Friend Class ppBasics3
                         ConstructedItemID = bBranch + "." + bFlatNodename
                     End If
                     ' The count is raised before storing, so names occupy indexes 1 to
-                    ' TagCountPub, matching the loop at 419.
+                    ' TagCountPub, matching the loop in FillTagsFromServerBrowser.
                     Module1.TagCountPub = Module1.TagCountPub + 1
                     If Module1.TagCountPub > UBound(Module1.TagNamesArrPub2) Then ReDim Preserve Module1.TagNamesArrPub2(2 * Module1.TagCountPub)
                     Module1.TagNamesArrPub2(Module1.TagCountPub) = ConstructedItemID
@@ -160,7 +160,7 @@ Friend Class ppBasics3
             Else
 
             End If
-            ' This undoes the MoveDown at 448. Without it, the next sibling branch would be looked
+            ' This undoes the MoveDown above. Without it, the next sibling branch would be looked
             ' up under the wrong node.
             Call AnOPCServerBrowser.MoveUp()
 
