@@ -140,16 +140,7 @@ Partial Public Class OPCButtonIOn
 
     Private Sub OPCItemChanged()
         'called from group datachanged event, part of subscribe
-        Dim DataValue As Double
-        Dim Quality As Short
-        Dim TimeStamp As Object
-        Dim Shift As Short = Control.ModifierKeys \ &H10000 'shift is 2
-
-        Dim ctrlr As String
         If Me.Enabled Then
-            TimeStamp = 0
-            Quality = 1
-            ctrlr = m_OutAddress
             ' Only a tag value equal to OutValuePressed shows the ON state; any other value,
             ' including one matching neither configured value, shows the OFF caption, colour and
             ' image.
@@ -192,12 +183,6 @@ Partial Public Class OPCButtonIOn
     Private Sub VirtualMouseDown()
         'to allow a scheduled system simulate a push button
         Dim DataValue As Double
-        Dim ctrlr As String
-        ' Keys.Shift (&H10000) gives 1, Keys.Control (&H20000) gives 2 and Keys.Alt (&H40000)
-        ' gives 4, summed when held together.
-        Dim Shift As Short = Control.ModifierKeys \ &H10000 'shift is 2
-        Dim ReplyType As Short
-        Dim AsyncTransactionID As Object
         Dim MsgBack As String
 
         'Is the button enabled, and port open
@@ -213,9 +198,6 @@ Partial Public Class OPCButtonIOn
         End If
         ' With no item (connect or add failed), a press writes nothing.
         If Me.Enabled AndAlso OPC_TagItemOut IsNot Nothing Then
-            AsyncTransactionID = 0
-            ReplyType = 1
-            ctrlr = m_OutAddress
             ' In toggle mode each press writes the opposite of the tag's current value, so the
             ' result follows the server, not the last press. If the tag holds neither value, the
             ' press writes the pressed value.
@@ -247,12 +229,6 @@ Partial Public Class OPCButtonIOn
 
     Private Sub Command1_MouseUp(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Command1.MouseUp
         Dim DataValue As Double
-        Dim ctrlr As String
-        ' MouseButtons.Left (&H100000) gives 1, Right gives 2 and Middle gives 4.
-        Dim Button As Short = eventArgs.Button \ &H100000
-        Dim Shift As Short = Control.ModifierKeys \ &H10000 'shift is 2
-        Dim ReplyType As Short
-        Dim AsyncTransactionID As Object
         ' With equal pressed and released values, nothing is written on release.
         If m_OutValuePressed = m_OutValueReleased Then
         Else
@@ -260,9 +236,6 @@ Partial Public Class OPCButtonIOn
                 ' Only momentary mode writes the released value; in toggle mode the press already
                 ' wrote the new state.
                 If m_ToggleButEnable = False Then
-                    AsyncTransactionID = 0
-                    ReplyType = 1
-                    ctrlr = m_OutAddress
                     DataValue = m_OutValueReleased
                     ' Clearing this lets DataChange update the look again.
                     StopTextUpdate = False
@@ -618,7 +591,6 @@ ErrHandler:
         Dim SyncReadError As Array
         Dim SyncReadValues As Array
         Dim mytagName As String
-        Dim temptagname() As String
 
 
         Try
@@ -719,8 +691,8 @@ ErrHandler:
 
     Private Sub OPCRemoveItemsNew()
 
-        Dim MyTest1 As Integer
-        MyTest1 = 1
+        Dim HeldItemCount As Integer
+        HeldItemCount = 1
         If Group Is Nothing Then
         Else
             If Group.OPCItems.Count Then
@@ -729,9 +701,9 @@ ErrHandler:
                     Dim ServerHandles() As Integer
                     Dim ItemCount As Short
                     Dim i As Short
-                    ReDim ServerHandles(MyTest1)
+                    ReDim ServerHandles(HeldItemCount)
                     ItemCount = 0
-                    For i = 1 To MyTest1
+                    For i = 1 To HeldItemCount
                         ' A server handle of 0 means no item is held; the reference is cleared
                         ' once its handle is queued for removal.
                         If OPC_TagItemOut.ServerHandle <> 0 Then
@@ -760,8 +732,8 @@ ErrHandler:
 
     Private Sub OPCRemoveItems()
 
-        Dim MyTest1 As Integer
-        MyTest1 = 1
+        Dim HeldItemCount As Integer
+        HeldItemCount = 1
         If Group Is Nothing Then
         Else
             If Group.OPCItems.Count Then
@@ -770,9 +742,9 @@ ErrHandler:
                     Dim ServerHandles() As Integer
                     Dim ItemCount As Short
                     Dim i As Short
-                    ReDim ServerHandles(MyTest1)
+                    ReDim ServerHandles(HeldItemCount)
                     ItemCount = 0
-                    For i = 1 To MyTest1
+                    For i = 1 To HeldItemCount
                         ' ItemServerHandles is filled only by AddItem, so this removes what that
                         ' routine added.
                         If ItemServerHandles(i) <> 0 Then
@@ -1221,8 +1193,6 @@ ErrHandler:
     ByRef Qualities As System.Array, ByRef TimeStamps As System.Array) Handles Group.DataChange
         ' the event reads the value from the specified object passed by the server to the group then triggers this event for us to write the values ino our array
         'if using events, this is a better way then doing syncread
-
-        Dim TagValue As Object
 
         ' The server passes changes for all items in the group, but this control has one item and
         ' always reads it through OPC_TagItemOut, so the arrays are not used.
