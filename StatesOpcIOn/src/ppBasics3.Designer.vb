@@ -32,9 +32,9 @@ Partial Class ppBasics3
         Me.Label3 = New System.Windows.Forms.Label()
         Me.Label4 = New System.Windows.Forms.Label()
         Me.GroupBox2 = New System.Windows.Forms.GroupBox()
-        Me.cmbOPCag = New System.Windows.Forms.ComboBox()
+        Me.cmbOPCTag = New System.Windows.Forms.ComboBox()
         Me.GroupBox3 = New System.Windows.Forms.GroupBox()
-        Me.cmbOPCag2 = New System.Windows.Forms.ComboBox()
+        Me.cmbOPCTag2 = New System.Windows.Forms.ComboBox()
         Me.SelectItems2 = New System.Windows.Forms.Button()
         Me.chkDisplayReurnedValue = New System.Windows.Forms.CheckBox()
         Me.cmbStateTriggerType = New System.Windows.Forms.ComboBox()
@@ -152,7 +152,7 @@ Partial Class ppBasics3
         '
         'GroupBox2
         '
-        Me.GroupBox2.Controls.Add(Me.cmbOPCag)
+        Me.GroupBox2.Controls.Add(Me.cmbOPCTag)
         Me.GroupBox2.Controls.Add(Me.SelectItems1)
         Me.GroupBox2.Location = New System.Drawing.Point(311, 6)
         Me.GroupBox2.Name = "GroupBox2"
@@ -161,17 +161,17 @@ Partial Class ppBasics3
         Me.GroupBox2.TabStop = False
         Me.GroupBox2.Text = "OPC Tag Button Out"
         '
-        'cmbOPCag
+        'cmbOPCTag
         '
-        Me.cmbOPCag.FormattingEnabled = True
-        Me.cmbOPCag.Location = New System.Drawing.Point(2, 43)
-        Me.cmbOPCag.Name = "cmbOPCag"
-        Me.cmbOPCag.Size = New System.Drawing.Size(371, 21)
-        Me.cmbOPCag.TabIndex = 3
+        Me.cmbOPCTag.FormattingEnabled = True
+        Me.cmbOPCTag.Location = New System.Drawing.Point(2, 43)
+        Me.cmbOPCTag.Name = "cmbOPCTag"
+        Me.cmbOPCTag.Size = New System.Drawing.Size(371, 21)
+        Me.cmbOPCTag.TabIndex = 3
         '
         'GroupBox3
         '
-        Me.GroupBox3.Controls.Add(Me.cmbOPCag2)
+        Me.GroupBox3.Controls.Add(Me.cmbOPCTag2)
         Me.GroupBox3.Controls.Add(Me.SelectItems2)
         Me.GroupBox3.Location = New System.Drawing.Point(312, 78)
         Me.GroupBox3.Name = "GroupBox3"
@@ -180,13 +180,13 @@ Partial Class ppBasics3
         Me.GroupBox3.TabStop = False
         Me.GroupBox3.Text = "OPC Tag States In"
         '
-        'cmbOPCag2
+        'cmbOPCTag2
         '
-        Me.cmbOPCag2.FormattingEnabled = True
-        Me.cmbOPCag2.Location = New System.Drawing.Point(2, 43)
-        Me.cmbOPCag2.Name = "cmbOPCag2"
-        Me.cmbOPCag2.Size = New System.Drawing.Size(371, 21)
-        Me.cmbOPCag2.TabIndex = 3
+        Me.cmbOPCTag2.FormattingEnabled = True
+        Me.cmbOPCTag2.Location = New System.Drawing.Point(2, 43)
+        Me.cmbOPCTag2.Name = "cmbOPCTag2"
+        Me.cmbOPCTag2.Size = New System.Drawing.Size(371, 21)
+        Me.cmbOPCTag2.TabIndex = 3
         '
         'SelectItems2
         '
@@ -424,9 +424,9 @@ Partial Class ppBasics3
     Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents Label4 As System.Windows.Forms.Label
     Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
-    Friend WithEvents cmbOPCag As System.Windows.Forms.ComboBox
+    Friend WithEvents cmbOPCTag As System.Windows.Forms.ComboBox
     Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
-    Friend WithEvents cmbOPCag2 As System.Windows.Forms.ComboBox
+    Friend WithEvents cmbOPCTag2 As System.Windows.Forms.ComboBox
     Friend WithEvents SelectItems2 As System.Windows.Forms.Button
     Friend WithEvents chkDisplayReurnedValue As System.Windows.Forms.CheckBox
     Friend WithEvents cmbStateTriggerType As System.Windows.Forms.ComboBox

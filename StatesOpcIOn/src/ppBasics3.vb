@@ -97,8 +97,8 @@ Friend Class ppBasics3
         dlgSelectItem3 = New AddItem3
 
         tbOPCServer.Text = Me.m_StateSelector.OPCServer
-        cmbOPCag.Text = Me.m_StateSelector.OPCTagButtonOut
-        cmbOPCag2.Text = Me.m_StateSelector.OPCTagStatesIn
+        cmbOPCTag.Text = Me.m_StateSelector.OPCTagButtonOut
+        cmbOPCTag2.Text = Me.m_StateSelector.OPCTagStatesIn
         txtOutValuePressed.Text = Me.m_StateSelector.OutValuePressed
         txtOutValueReleased.Text = Me.m_StateSelector.OutValueReleased
         chkToggleButEnable.Checked = Me.m_StateSelector.ToggleButEnable
@@ -123,7 +123,7 @@ Friend Class ppBasics3
         End If
     End Sub
 
-    Private Sub cmbOPCag_DropDown(sender As Object, e As EventArgs) Handles cmbOPCag.DropDown
+    Private Sub cmbOPCTag_DropDown(sender As Object, e As EventArgs) Handles cmbOPCTag.DropDown
         ' The browse runs once per server named in the text box and fills both tag lists at the
         ' same time.
         If flgFilledFromBrowser = False Then
@@ -153,13 +153,13 @@ Friend Class ppBasics3
             Server.Disconnect()
         End Try
         ' Add all tags to the combo, in place of any listed before.
-        cmbOPCag.Items.Clear()
-        cmbOPCag2.Items.Clear()
+        cmbOPCTag.Items.Clear()
+        cmbOPCTag2.Items.Clear()
         Dim CntrPub As Long
         ' Tag names sit at indexes 1 to TagCountPub, in the order Browser added them.
         For CntrPub = 1 To TagCountPub
-            cmbOPCag.Items.Add(TagNamesArrPub2(CntrPub))
-            cmbOPCag2.Items.Add(TagNamesArrPub2(CntrPub))
+            cmbOPCTag.Items.Add(TagNamesArrPub2(CntrPub))
+            cmbOPCTag2.Items.Add(TagNamesArrPub2(CntrPub))
         Next
         flgFilledFromBrowser = True
     End Sub
@@ -240,12 +240,12 @@ Friend Class ppBasics3
     ''' typed text is dropped. The server passed is the text box's, saved or not.
     ''' </summary>
     Private Sub SelectItems1_Click(sender As Object, e As EventArgs) Handles SelectItems1.Click
-        dlgSelectItem3.ItemID.Text = cmbOPCag.Text
+        dlgSelectItem3.ItemID.Text = cmbOPCTag.Text
         dlgSelectItem3.lclOPCserver = tbOPCServer.Text
         If dlgSelectItem3.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            cmbOPCag.Text = dlgSelectItem3.ItemID.Text
+            cmbOPCTag.Text = dlgSelectItem3.ItemID.Text
         Else
-            cmbOPCag.Text = Me.m_StateSelector.OPCTagButtonOut
+            cmbOPCTag.Text = Me.m_StateSelector.OPCTagButtonOut
         End If
     End Sub
     Friend Sub getIngredientsFromDataset(dsIngredients As System.Data.DataSet)
@@ -263,12 +263,12 @@ Friend Class ppBasics3
         Me.Close()
     End Sub
     Private Sub SelectItems2_Click(sender As Object, e As EventArgs) Handles SelectItems2.Click
-        dlgSelectItem3.ItemID.Text = cmbOPCag2.Text
+        dlgSelectItem3.ItemID.Text = cmbOPCTag2.Text
         dlgSelectItem3.lclOPCserver = tbOPCServer.Text
         If dlgSelectItem3.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            cmbOPCag2.Text = dlgSelectItem3.ItemID.Text
+            cmbOPCTag2.Text = dlgSelectItem3.ItemID.Text
         Else
-            cmbOPCag2.Text = Me.m_StateSelector.OPCTagStatesIn
+            cmbOPCTag2.Text = Me.m_StateSelector.OPCTagStatesIn
         End If
     End Sub
     ''' <summary>
@@ -359,8 +359,8 @@ Friend Class ppBasics3
         m_StateSelector._States1.Image4 = dgvStates.Rows.Item(3).Cells("Imagedg").Value
 
         Me.m_StateSelector.OPCServer = tbOPCServer.Text
-        Me.m_StateSelector.OPCTagButtonOut = cmbOPCag.Text
-        Me.m_StateSelector.OPCTagStatesIn = cmbOPCag2.Text
+        Me.m_StateSelector.OPCTagButtonOut = cmbOPCTag.Text
+        Me.m_StateSelector.OPCTagStatesIn = cmbOPCTag2.Text
         Me.m_StateSelector.OutValuePressed = txtOutValuePressed.Text
         Me.m_StateSelector.OutValueReleased = txtOutValueReleased.Text
         Me.m_StateSelector.ToggleButEnable = chkToggleButEnable.Checked
@@ -375,11 +375,11 @@ Friend Class ppBasics3
         Me.Close()
     End Sub
 
-    Private Sub cmbOPCag_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbOPCag.SelectedIndexChanged
+    Private Sub cmbOPCTag_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbOPCTag.SelectedIndexChanged
 
     End Sub
 
-    Private Sub cmbOPCag2_DropDown(sender As Object, e As EventArgs) Handles cmbOPCag2.DropDown
+    Private Sub cmbOPCTag2_DropDown(sender As Object, e As EventArgs) Handles cmbOPCTag2.DropDown
         If flgFilledFromBrowser = False Then
             FillTagsFromServerBrowser()
         End If

@@ -99,8 +99,8 @@ Friend Class ppBasicsN
 		dlgSelectItem3 = New AddItem3()
 
 		tbOPCServer.Text = m_StateSelector.OPCServer
-		cmbOPCag.Text = m_StateSelector.OPCTagButtonOut
-		cmbOPCag2.Text = m_StateSelector.OPCTagStatesIn
+		cmbOPCTag.Text = m_StateSelector.OPCTagButtonOut
+		cmbOPCTag2.Text = m_StateSelector.OPCTagStatesIn
 		txtOutValuePressed.Text = m_StateSelector.OutValuePressed
 		txtOutValueReleased.Text = m_StateSelector.OutValueReleased
 		chkToggleButEnable.Checked = m_StateSelector.ToggleButEnable
@@ -151,8 +151,8 @@ Friend Class ppBasicsN
         m_StateSelector._States1.Image4 = dgvStates.Rows(3).Cells("Imagedg").Value
 
 		m_StateSelector.OPCServer = tbOPCServer.Text
-		m_StateSelector.OPCTagButtonOut = cmbOPCag.Text
-		m_StateSelector.OPCTagStatesIn = cmbOPCag2.Text
+		m_StateSelector.OPCTagButtonOut = cmbOPCTag.Text
+		m_StateSelector.OPCTagStatesIn = cmbOPCTag2.Text
 		m_StateSelector.OutValuePressed = txtOutValuePressed.Text
 		m_StateSelector.OutValueReleased = txtOutValueReleased.Text
 		m_StateSelector.ToggleButEnable = chkToggleButEnable.Checked
@@ -232,11 +232,11 @@ Friend Class ppBasicsN
 		End If
 	End Sub
 
-	Private Sub cmbOPCag_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbOPCag.Click
+	Private Sub cmbOPCTag_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbOPCTag.Click
 	End Sub
 
 
-	Private Sub cmbOPCag_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbOPCag.DropDown
+	Private Sub cmbOPCTag_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbOPCTag.DropDown
 		If flgFilledFromBrowser = False Then
 			FillTagsFromServerBrowser()
 		End If
@@ -246,7 +246,7 @@ Friend Class ppBasicsN
 
 	End Sub
 
-	Private Sub cmbOPCag2_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbOPCag2.DropDown
+	Private Sub cmbOPCTag2_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbOPCTag2.DropDown
 		If flgFilledFromBrowser = False Then
 			FillTagsFromServerBrowser()
 		End If
@@ -278,11 +278,11 @@ Friend Class ppBasicsN
 		End Try
 		' TagCountPub is incremented before each store, so the names sit at indexes 1 through
 		' TagCountPub; they replace any listed before.
-		cmbOPCag.Items.Clear()
-		cmbOPCag2.Items.Clear()
+		cmbOPCTag.Items.Clear()
+		cmbOPCTag2.Items.Clear()
 		For i = 1 To TagCountPub
-			cmbOPCag.Items.Add(TagNamesArrPub2(i))
-			cmbOPCag2.Items.Add(TagNamesArrPub2(i))
+			cmbOPCTag.Items.Add(TagNamesArrPub2(i))
+			cmbOPCTag2.Items.Add(TagNamesArrPub2(i))
 		Next i
 		' The tag list is filled once per server named in tbOPCServer, and both combo boxes share
 		' it. Later drop-downs skip the server.
@@ -364,17 +364,17 @@ Friend Class ppBasicsN
 
 
 	Private Sub SelectItems1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectItems1.Click
-		dlgSelectItem3.ItemID.Text = cmbOPCag.Text
+		dlgSelectItem3.ItemID.Text = cmbOPCTag.Text
 		dlgSelectItem3.lclOPCserver = tbOPCServer.Text
 
 		Dim dlgResult As DialogResult = dlgSelectItem3.ShowDialog()
 		If dlgResult = System.Windows.Forms.DialogResult.OK Then
-			cmbOPCag.Text = dlgSelectItem3.ItemID.Text
+			cmbOPCTag.Text = dlgSelectItem3.ItemID.Text
 			SetDirty()
 		Else
 			' Cancel restores the saved tag, not the text that was in the box before the dialog
 			' opened.
-			cmbOPCag.Text = m_StateSelector.OPCTagButtonOut
+			cmbOPCTag.Text = m_StateSelector.OPCTagButtonOut
 		End If
 
 
@@ -382,16 +382,16 @@ Friend Class ppBasicsN
 
 
 	Private Sub SelectItems2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectItems2.Click
-		dlgSelectItem3.ItemID.Text = cmbOPCag2.Text
+		dlgSelectItem3.ItemID.Text = cmbOPCTag2.Text
 		dlgSelectItem3.lclOPCserver = tbOPCServer.Text
 		Dim dlgResult As DialogResult = dlgSelectItem3.ShowDialog()
 		If dlgResult = System.Windows.Forms.DialogResult.OK Then
-			cmbOPCag2.Text = dlgSelectItem3.ItemID.Text
+			cmbOPCTag2.Text = dlgSelectItem3.ItemID.Text
 			SetDirty()
 		Else
 			' Cancel restores the saved tag, not the text that was in the box before the dialog
 			' opened.
-			cmbOPCag2.Text = m_StateSelector.OPCTagStatesIn
+			cmbOPCTag2.Text = m_StateSelector.OPCTagStatesIn
 		End If
 	End Sub
 
@@ -458,28 +458,28 @@ Friend Class ppBasicsN
 	''' <summary>
 	''' Focusing the box alone marks the page dirty.
 	''' </summary>
-	Private Sub cmbOPCag_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbOPCag.Enter
+	Private Sub cmbOPCTag_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbOPCTag.Enter
 		'If the component value has changed then set fDirty
 		'so that the property page tells its client that the value has changed
 		SetDirty()
 
 	End Sub
 
-	Private Sub cmbOPCag_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbOPCag.SelectedIndexChanged
+	Private Sub cmbOPCTag_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbOPCTag.SelectedIndexChanged
 		'If the component value has changed then set fDirty
 		'so that the property page tells its client that the value has changed
 		SetDirty()
 
 	End Sub
 
-	Private Sub cmbOPCag2_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbOPCag2.Enter
+	Private Sub cmbOPCTag2_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbOPCTag2.Enter
 		'If the component value has changed then set fDirty
 		'so that the property page tells its client that the value has changed
 		SetDirty()
 
 	End Sub
 
-	Private Sub cmbOPCag2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbOPCag2.SelectedIndexChanged
+	Private Sub cmbOPCTag2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbOPCTag2.SelectedIndexChanged
 		'If the component value has changed then set fDirty
 		'so that the property page tells its client that the value has changed
 		SetDirty()
