@@ -21,7 +21,7 @@ Friend Class ppBasics3
 
 #End Region
 
-    Private dlgSelectColor2 As ConnectDlg
+    Private dlgSelectServer As ConnectDlg
     Private dlgSelectItem3 As AddItem3
     Dim AnOPCServerBrowser As OPCBrowser
     Dim Server As OPCServer
@@ -93,7 +93,7 @@ Friend Class ppBasics3
 
         ' Both dialogs are created once here and reused by the button handlers, which depend on
         ' Load having run first.
-        dlgSelectColor2 = New ConnectDlg
+        dlgSelectServer = New ConnectDlg
         dlgSelectItem3 = New AddItem3
 
         tbOPCServer.Text = Me.m_StateSelector.OPCServer
@@ -118,8 +118,8 @@ Friend Class ppBasics3
 
     Private Sub BrowseServers_Click(sender As System.Object, e As System.EventArgs) Handles BrowseServers.Click
         ' Only a server that the dialog connected to with OK replaces the one in the text box.
-        If dlgSelectColor2.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            tbOPCServer.Text = dlgSelectColor2.fServerName
+        If dlgSelectServer.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            tbOPCServer.Text = dlgSelectServer.fServerName
         End If
     End Sub
 

@@ -11,7 +11,7 @@ Friend Class ppBasicsN
 	'cStates is a class that contains the properties
 	' of the "states of the control"
 	Friend f As New cStates1
-	Private dlgSelectColor2 As ConnectDlg
+	Private dlgSelectServer As ConnectDlg
 	Private dlgSelectItem3 As AddItem3
 	Private AnOPCServerBrowser As OPCAutomation.OPCBrowser
 	Private Server As OPCAutomation.OPCServer
@@ -95,7 +95,7 @@ Friend Class ppBasicsN
 
 		' The dialogs are created on each load and reused by the browse buttons for the life of
 		' the page.
-		dlgSelectColor2 = New ConnectDlg()
+		dlgSelectServer = New ConnectDlg()
 		dlgSelectItem3 = New AddItem3()
 
 		tbOPCServer.Text = m_StateSelector.OPCServer
@@ -226,8 +226,8 @@ Friend Class ppBasicsN
 
 	Private Sub BrowseServers_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BrowseServers.Click
 		' Only a server that the dialog connected to with OK replaces the one in the box.
-		If dlgSelectColor2.ShowDialog() = DialogResult.OK Then
-			tbOPCServer.Text = dlgSelectColor2.fServerName
+		If dlgSelectServer.ShowDialog() = DialogResult.OK Then
+			tbOPCServer.Text = dlgSelectServer.fServerName
 			SetDirty()
 		End If
 	End Sub
