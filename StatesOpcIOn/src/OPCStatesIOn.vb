@@ -1025,25 +1025,25 @@ System.ComponentModel.Category("Settings for States Display")> _
 
         ' Before setup, or with no output item, a press writes nothing.
         If Enabled AndAlso OPC_TagItemOut IsNot Nothing Then
-            Dim DataValueMin As Integer
+            Dim DataValue As Integer
 
             ' Toggle mode reads the output tag's current value. If it equals the pressed value,
             ' the released value is written; otherwise the pressed value is written.
             If m_ToggleButEnable Then
                 If OPC_TagItemOut.Value = m_OutValuePressed Then
-                    ' DataValueMin is an Integer, so the string settings are converted on
+                    ' DataValue is an Integer, so the string settings are converted on
                     ' assignment. A non-numeric value throws here, and nothing in this method
                     ' catches it.
-                    DataValueMin = m_OutValueReleased
+                    DataValue = m_OutValueReleased
                 Else
-                    DataValueMin = m_OutValuePressed
+                    DataValue = m_OutValuePressed
                 End If
             Else
-                DataValueMin = m_OutValuePressed
+                DataValue = m_OutValuePressed
             End If
 
             ' OPC_TagItemOut exists only after setup has added the items.
-            OPC_TagItemOut.Write(DataValueMin)
+            OPC_TagItemOut.Write(DataValue)
         End If
 
     End Sub
@@ -1056,7 +1056,7 @@ System.ComponentModel.Category("Settings for States Display")> _
     ''' With Command1 at (1,1), this leaves a one-pixel strip of the control's BackColor
     ''' (BorderColor) along the top and left edges.
     ''' </summary>
-    Private Sub OPCButtonIOEx_Resize(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Resize
+    Private Sub OPCStatesIOn_Resize(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Resize
         Command1.Width = Me.Width - 1
         Command1.Height = Me.Height - 1
 
@@ -1077,7 +1077,7 @@ System.ComponentModel.Category("Settings for States Display")> _
 
     End Sub
 
-    Private Sub OPCButtonIOn_Click(ByVal Sender As Object, ByVal e As System.EventArgs) Handles Me.Click
+    Private Sub OPCStatesIOn_Click(ByVal Sender As Object, ByVal e As System.EventArgs) Handles Me.Click
 
 
         RaiseEvent mouseClick2()
@@ -1136,7 +1136,7 @@ System.ComponentModel.Category("Settings for States Display")> _
     ''' <summary>
     ''' OPC setup is deferred to the first Timer1 tick, 1000 ms after load.
     ''' </summary>
-    Private Sub OPCButtonIOEx_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub OPCStatesIOn_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Timer1.Enabled = True
 
@@ -1550,15 +1550,15 @@ ErrorHandler:
     ''' toggle mode, where the pressed write stands until the next press.
     ''' </summary>
     Private Sub Command1_MouseUp1(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Command1.MouseUp
-        Dim DataValueMin As Integer
+        Dim DataValue As Integer
         If m_OutValuePressed = m_OutValueReleased Then Exit Sub
         If Enabled AndAlso OPC_TagItemOut IsNot Nothing Then
             If Not m_ToggleButEnable Then
 
 
-                DataValueMin = m_OutValueReleased
+                DataValue = m_OutValueReleased
 
-                OPC_TagItemOut.Write(DataValueMin)
+                OPC_TagItemOut.Write(DataValue)
 
             End If
         End If

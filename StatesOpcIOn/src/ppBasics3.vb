@@ -30,11 +30,11 @@ Friend Class ppBasics3
     ''' The caller must assign this before the form loads, because Load reads every setting from it.
     ''' </summary>
     Public m_StateSelector As OPCStatesIOn
-    Private Sub StatesProps_Activated(sender As Object, e As EventArgs) Handles Me.Activated
+    Private Sub ppBasics3_Activated(sender As Object, e As EventArgs) Handles Me.Activated
 
     End Sub
 
-    Private Sub StatesProps_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub ppBasics3_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         With dgvStates
             .Name = "States Settings"
             .AutoSizeRowsMode = DataGridViewAutoSizeRowsMode.None
