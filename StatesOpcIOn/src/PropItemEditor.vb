@@ -31,8 +31,7 @@ Public Class PropItemEditor
         ' control; any other owner throws InvalidCastException.
         Dim m_StateSelector As OPCStatesIOn = CType(context.Instance, OPCStatesIOn)
 
-        Dim option_1 As String = ""
-        Dim option_2 As String = ""
+        Dim ItemName As String = ""
 
         Dim dlg As New AddItem3
         dlg.ItemID.Text = value
@@ -43,16 +42,16 @@ Public Class PropItemEditor
         ' On cancel the control's current OPCTagStatesIn is returned instead of the incoming
         ' value.
         If dlg.ShowDialog() = DialogResult.OK Then
-            option_1 = dlg.ItemID.Text
+            ItemName = dlg.ItemID.Text
         Else
-            option_1 = m_StateSelector.OPCTagStatesIn
+            ItemName = m_StateSelector.OPCTagStatesIn
         End If
 
         ' Tells the designer the component changed so the form is marked modified; this runs on OK
         ' and on cancel alike.
         context.OnComponentChanged()
         dlg.Dispose()
-        Return option_1
+        Return ItemName
     End Function
 End Class
 
@@ -99,18 +98,16 @@ Friend Class SelectedEditorStates
                           GetType(System.Windows.Forms.Design.IWindowsFormsEditorService)), System.Windows.Forms.Design.IWindowsFormsEditorService)
         If editorService Is Nothing Then Return value
         Dim m_StateSelector As OPCStatesIOn = CType(context.Instance, OPCStatesIOn)
-        Dim option_1 As String = ""
-        Dim option_2 As String = ""
-        Dim option_3 As Int16 = 1
+        Dim NewState As Int16 = 1
         Dim dlg As New StatesProps
         If dlg.ShowDialog() = DialogResult.OK Then
         Else
 
         End If
         dlg.Dispose()
-        option_3 = 2
+        NewState = 2
         context.OnComponentChanged()
-        Return option_3
+        Return NewState
     End Function
 End Class
 
@@ -131,19 +128,18 @@ Friend Class SelectedEditorTagOut
               GetType(System.Windows.Forms.Design.IWindowsFormsEditorService)), System.Windows.Forms.Design.IWindowsFormsEditorService)
         If editorService Is Nothing Then Return value
         Dim m_StateSelector As OPCStatesIOn = CType(context.Instance, OPCStatesIOn)
-        Dim option_1 As String = ""
-        Dim option_2 As String = ""
+        Dim ItemName As String = ""
         Dim dlg As New AddItem3
         dlg.ItemID.Text = value
         dlg.lclOPCserver = m_StateSelector.OPCServer
         If dlg.ShowDialog() = DialogResult.OK Then
-            option_2 = dlg.ItemID.Text
+            ItemName = dlg.ItemID.Text
         Else
-            option_2 = m_StateSelector.OPCTagButtonOut
+            ItemName = m_StateSelector.OPCTagButtonOut
         End If
         context.OnComponentChanged()
         dlg.Dispose()
-        Return option_2
+        Return ItemName
     End Function
 End Class
 

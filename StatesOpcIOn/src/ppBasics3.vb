@@ -169,8 +169,6 @@ Friend Class ppBasics3
     ''' branch "Motor" under "Line1" gives "Line1.Motor.Speed". A leaf at the root keeps its name.
     ''' </summary>
     Private Sub Browser(ByRef bNodeName As String)
-        Dim pOPCItemIDs As OPCItemIDs
-        Dim errs() As Long
         Dim vItemIDs() As String
         Dim i As Integer
         Dim CurrentPos As Integer
