@@ -22,7 +22,6 @@ Friend Class ppBasics3
     ''' </summary>
     Private Sub ppBasics3_Load(ByVal sender As Object, _
                   ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim i As Short
         dlgSelectServer = New ConnectDlg
         dlgSelectItem3 = New AddItem3
         ' following code executed when the form is loaded 
@@ -86,7 +85,6 @@ Friend Class ppBasics3
 
     Private Sub Browser(ByRef bNodeName As String)
         Dim bFlatNodename As String
-        Dim bLeaf As String
         Dim bBranch As String
         Dim ConstructedItemID As String
         Dim lorg As Long
@@ -183,8 +181,6 @@ Friend Class ppBasics3
     End Sub
 
     Friend Sub getIngredientsFromDataset(ByVal dsIngredients As DataSet)
-        Dim i As Short
-        Dim r As DataRow
     End Sub
 
     Private Sub Button2_Click(ByVal sender As Object, ByVal e As System.EventArgs)
