@@ -67,8 +67,6 @@ Public Class StatesProps
     End Sub
 
     Friend Sub getIngredientsFromDataset(ByVal dsIngredients As DataSet)
-        Dim i As Int16
-        Dim row As DataRow
 
     End Sub
     Private Sub Button2_Click(ByVal sender As System.Object, _

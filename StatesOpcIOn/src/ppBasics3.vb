@@ -247,8 +247,6 @@ Friend Class ppBasics3
         End If
     End Sub
     Friend Sub getIngredientsFromDataset(dsIngredients As System.Data.DataSet)
-        Dim CntrDrs As Int16
-        Dim drItem As System.Data.DataRow
     End Sub
 
     ''' <summary>
