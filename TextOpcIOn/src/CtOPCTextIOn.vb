@@ -341,12 +341,11 @@ Public Class CtOPCTextIOn
 
     Private Sub SyncWrite(ByRef DataValue As Object, ByRef errorstr As String)
         Dim ItemCountS As Integer
-        Dim ItemServerErrors As Array, Errors As Array
+        Dim ItemServerErrors As Array
         Dim Success As Boolean
-        Dim NumItems As Integer
         Dim TransactionID As Integer
         Dim ItemClientHandles(MAXALARMS) As Integer
-        Dim ItemServerArray(1) As Object, QualityArr As Object, TimeStampArr As Object
+        Dim ItemServerArray(1) As Object
 
         Try
 
@@ -393,12 +392,9 @@ Public Class CtOPCTextIOn
 
     Private Sub AsyncWrite()
         Dim ItemCountS As Integer
-        Dim CancelID As Integer
-        Dim ItemServerErrors As Array
         Dim TransactionID As Integer
-        Dim Success As Boolean, ItemsArrived As Boolean
+        Dim Success As Boolean
         Dim wvaluepd As Double
-        Dim NumItems As Integer
         Dim ItemClientHandles(MAXALARMS) As Integer
         Dim ItemServerArray(1) As Object
         Dim wvalueOffScalep As Double
@@ -1005,30 +1001,17 @@ AddGroup_Error:
         Dim ItemCountS As Integer
         Dim ItemServerErrors As Array, Errors As Array
         Dim OPCItem As OPCAutomation.OPCItem
-        Dim ServerHandles() As Short
         Dim QualityArr As Array, TimeStampArr As Array
         Dim TagNames() As String
         Dim Descriptors() As String
         Dim TagTypes() As String
         Dim ReqDataTypes() As Integer
         Dim ReqAccessRights() As Short
-        Dim gravalue As String
-        Dim TagAlarmAreaA As Array
-        Dim length As Integer
-        Dim result As Integer
-        Dim ClientHandle As Integer
         Dim i As Integer
-        Dim t As Integer
-        Dim arr() As Object
         Dim ServerH As Integer
         Dim S As String
         Dim TagKey As String
-        Dim regEx As System.Text.RegularExpressions.Regex
-        Dim Pattern As String
-        Dim reg As System.Text.RegularExpressions.Regex
-        Dim joinstr As String
         Dim GoodTagCount As Integer
-        Dim TagIndex As Integer
         Dim BadTagCount As Integer
         Try
             DicTagName = CreateObject("Scripting.Dictionary", "")
@@ -1234,12 +1217,12 @@ AddGroup_Error:
 
     End Sub
     Private Sub Browser(ByRef bNodeName As String)
-        Dim x As Short, IsLeaf As Boolean
+        Dim x As Short
         Dim branchName As String, leafName As String, tagNam As String
         Dim i As Short, y As Short
         Dim CurrentOrganization As Integer, CurrentFilter As String
         Dim tagarrt() As String
-        Dim length As Short, goodcnt As Short
+        Dim length As Short
         CurrentOrganization = AnOPCServerBrowser.Organization() ' current organization
 
         CurrentFilter = AnOPCServerBrowser.Filter()
@@ -1365,12 +1348,9 @@ AddGroup_Error:
         Dim CancelID As Integer
         Dim ItemServerErrors As Array
         Dim TransactionID As Integer
-        Dim Success As Boolean, ItemsArrived As Boolean
-        Dim wvaluepd As Double
-        Dim NumItems As Integer
+        Dim Success As Boolean
         Dim ItemClientHandles(MAXALARMS) As Integer
         Dim ItemServerArray(1) As Object
-        Dim wvalueOffScalep As Double
         Try
 
             If ItemsInServer = False Then Exit Sub
@@ -1560,7 +1540,6 @@ AddGroup_Error:
         Dim j As Short
         Dim l As Short
         Dim v As Double
-        Dim Result As Double
         Dim st As String
         Dim thisstring As String
         Dim length As Short

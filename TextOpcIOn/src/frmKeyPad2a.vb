@@ -39,7 +39,6 @@ Public Class frmKeyPad2a
     End Sub
 
     Private Sub cmdOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOk.Click
-        Dim InputCanceled As Boolean
         Dim Max As Single
         Dim Min As Single
         Max = pInputMax
@@ -64,7 +63,6 @@ Public Class frmKeyPad2a
     End Sub
 
     Private Sub frmKeyPad_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Activated
-        Dim I As Object
     End Sub
 
     Private Sub frmKeyPadr(ByVal KeyChar As String)

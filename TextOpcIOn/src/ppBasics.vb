@@ -227,7 +227,6 @@ Friend Class ppBasics
         ' Walks the whole tag tree of the server in tbOPCServer and lists each tag in the
         ' drop-down.
         Dim i As Long
-        Dim stat As String
 
         Server = New OPCAutomation.OPCServer
 
