@@ -10,7 +10,7 @@ Partial Class ppBasics
     Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents OK_Button As System.Windows.Forms.Button
     Friend WithEvents Cancel_Button As System.Windows.Forms.Button
-    Friend WithEvents cmbOPCag As System.Windows.Forms.ComboBox
+    Friend WithEvents cmbOPCTag As System.Windows.Forms.ComboBox
     Friend WithEvents SelectItems1 As System.Windows.Forms.Button
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox

@@ -22,7 +22,7 @@ Friend Class ppBasics
 
         'Create the controls and lay them out.
         Me.TableLayoutPanel1 = New System.Windows.Forms.TableLayoutPanel
-        Me.cmbOPCag = New System.Windows.Forms.ComboBox
+        Me.cmbOPCTag = New System.Windows.Forms.ComboBox
         Me.SelectItems1 = New System.Windows.Forms.Button
         Me.GroupBox1 = New System.Windows.Forms.GroupBox
         Me.tbOPCServer = New System.Windows.Forms.TextBox
@@ -34,13 +34,13 @@ Friend Class ppBasics
         Me.GroupBox2.SuspendLayout()
         Me.SuspendLayout()
         '
-        'cmbOPCag
+        'cmbOPCTag
         '
-        Me.cmbOPCag.FormattingEnabled = True
-        Me.cmbOPCag.Location = New System.Drawing.Point(4, 47)
-        Me.cmbOPCag.Name = "cmbOPCag"
-        Me.cmbOPCag.Size = New System.Drawing.Size(332, 21)
-        Me.cmbOPCag.TabIndex = 2
+        Me.cmbOPCTag.FormattingEnabled = True
+        Me.cmbOPCTag.Location = New System.Drawing.Point(4, 47)
+        Me.cmbOPCTag.Name = "cmbOPCTag"
+        Me.cmbOPCTag.Size = New System.Drawing.Size(332, 21)
+        Me.cmbOPCTag.TabIndex = 2
         '
         'SelectItems1
         '
@@ -98,7 +98,7 @@ Friend Class ppBasics
         '
         'GroupBox2
         '
-        Me.GroupBox2.Controls.Add(Me.cmbOPCag)
+        Me.GroupBox2.Controls.Add(Me.cmbOPCTag)
         Me.GroupBox2.Controls.Add(Me.Label7)
         Me.GroupBox2.Controls.Add(Me.SelectItems1)
         Me.GroupBox2.Location = New System.Drawing.Point(7, 113)
@@ -143,7 +143,7 @@ Friend Class ppBasics
         Me.m_StateSelector = CType(Component, CtOPCTextIOn)
         'Set the UI values.
         tbOPCServer.Text = m_StateSelector.OPCServer
-        cmbOPCag.Text = m_StateSelector.OPCioTagName
+        cmbOPCTag.Text = m_StateSelector.OPCioTagName
 
     End Sub
 
@@ -151,7 +151,7 @@ Friend Class ppBasics
 
         'Set the component values.
         m_StateSelector.OPCServer = tbOPCServer.Text
-        m_StateSelector.OPCioTagName = cmbOPCag.Text
+        m_StateSelector.OPCioTagName = cmbOPCTag.Text
 
     End Sub
 
@@ -193,7 +193,7 @@ Friend Class ppBasics
         SetDirty()
     End Sub
 
-    Private Sub cmbOPCag_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbOPCag.Click
+    Private Sub cmbOPCTag_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbOPCTag.Click
 
     End Sub
 
@@ -206,7 +206,7 @@ Friend Class ppBasics
         SetDirty()
     End Sub
 
-    Private Sub cmbOPCag_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbOPCag.TextChanged
+    Private Sub cmbOPCTag_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbOPCTag.TextChanged
         SetDirty()
     End Sub
 
@@ -214,7 +214,7 @@ Friend Class ppBasics
     ''' The list is filled only once per server, and only after a browse succeeds, so a failed browse
     ''' is retried on the next drop-down. SetDirty runs whether or not the fill succeeded.
     ''' </summary>
-    Private Sub cmbOPCag_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbOPCag.DropDown
+    Private Sub cmbOPCTag_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbOPCTag.DropDown
 
         If flgFilledFromBrowser = False Then
             FillTagsFromServerBrowser()
@@ -249,10 +249,10 @@ Friend Class ppBasics
                 Finally
                     Server.Disconnect()
                 End Try
-                Me.cmbOPCag.Items.Clear()
+                Me.cmbOPCTag.Items.Clear()
 
                 For i = 1 To TagCountPub
-                    Me.cmbOPCag.Items.Add(TagNamesArrPub2(i))
+                    Me.cmbOPCTag.Items.Add(TagNamesArrPub2(i))
 
                 Next
 
@@ -364,19 +364,19 @@ Friend Class ppBasics
     Private Sub SelectItems1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectItems1.Click
 
         ' The dialog starts from the tag text currently shown and the server in tbOPCServer.
-        dlgSelectItem3.ItemID.Text = cmbOPCag.Text
+        dlgSelectItem3.ItemID.Text = cmbOPCTag.Text
         dlgSelectItem3.lclOPCserver = tbOPCServer.Text
 
         If dlgSelectItem3.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
 
-            cmbOPCag.Text = dlgSelectItem3.ItemID.Text
+            cmbOPCTag.Text = dlgSelectItem3.ItemID.Text
             SetDirty()
         Else
 
             ' On cancel, any text typed into the combo is replaced with the component's stored tag
             ' name.
-            cmbOPCag.Text = m_StateSelector.OPCioTagName
+            cmbOPCTag.Text = m_StateSelector.OPCioTagName
 
         End If
 

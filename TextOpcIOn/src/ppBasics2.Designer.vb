@@ -23,7 +23,7 @@ Partial Class ppBasics2
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.tbOPCTag = New System.Windows.Forms.TextBox()
-        Me.cmbOPCag = New System.Windows.Forms.ComboBox()
+        Me.cmbOPCTag = New System.Windows.Forms.ComboBox()
         Me.SelectItems1 = New System.Windows.Forms.Button()
         Me.txtOPCitems = New System.Windows.Forms.TextBox()
         Me.GroupBox1 = New System.Windows.Forms.GroupBox()
@@ -45,13 +45,13 @@ Partial Class ppBasics2
         Me.tbOPCTag.Size = New System.Drawing.Size(37, 20)
         Me.tbOPCTag.TabIndex = 1
         '
-        'cmbOPCag
+        'cmbOPCTag
         '
-        Me.cmbOPCag.FormattingEnabled = True
-        Me.cmbOPCag.Location = New System.Drawing.Point(4, 47)
-        Me.cmbOPCag.Name = "cmbOPCag"
-        Me.cmbOPCag.Size = New System.Drawing.Size(332, 21)
-        Me.cmbOPCag.TabIndex = 2
+        Me.cmbOPCTag.FormattingEnabled = True
+        Me.cmbOPCTag.Location = New System.Drawing.Point(4, 47)
+        Me.cmbOPCTag.Name = "cmbOPCTag"
+        Me.cmbOPCTag.Size = New System.Drawing.Size(332, 21)
+        Me.cmbOPCTag.TabIndex = 2
         '
         'SelectItems1
         '
@@ -132,7 +132,7 @@ Partial Class ppBasics2
         '
         'GroupBox2
         '
-        Me.GroupBox2.Controls.Add(Me.cmbOPCag)
+        Me.GroupBox2.Controls.Add(Me.cmbOPCTag)
         Me.GroupBox2.Controls.Add(Me.Label7)
         Me.GroupBox2.Controls.Add(Me.SelectItems1)
         Me.GroupBox2.Location = New System.Drawing.Point(7, 113)
@@ -170,7 +170,7 @@ Partial Class ppBasics2
 
     End Sub
     Friend WithEvents tbOPCTag As System.Windows.Forms.TextBox
-    Friend WithEvents cmbOPCag As System.Windows.Forms.ComboBox
+    Friend WithEvents cmbOPCTag As System.Windows.Forms.ComboBox
     Friend WithEvents SelectItems1 As System.Windows.Forms.Button
     Friend WithEvents txtOPCitems As System.Windows.Forms.TextBox
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox

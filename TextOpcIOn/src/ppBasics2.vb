@@ -35,7 +35,7 @@ Public Class ppBasics2
 
     End Sub
 
-    Private Sub cmbOPCag_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles cmbOPCag.SelectedIndexChanged
+    Private Sub cmbOPCTag_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles cmbOPCTag.SelectedIndexChanged
 
     End Sub
 
