@@ -455,7 +455,7 @@ Public Class CtOPCTextIOn
         End Try
     End Sub
 
-    Private Sub OPCButtonIOEx_Resize(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Resize
+    Private Sub CtOPCTextIOn_Resize(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Resize
 
         ' The panel is 1 pixel smaller than the control, and the text box is 2 smaller than the
         ' panel. A 72x32 control gives a 71x31 panel and a 69x29 text box. A BorderWidth of 0
@@ -1507,7 +1507,7 @@ AddGroup_Error:
 
     End Sub
 
-    Private Sub OPCButtonIOEx_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub CtOPCTextIOn_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' set up stand alone KeypadEnableChange
         dlgKeyPad = New frmKeyPad2
