@@ -342,7 +342,7 @@ Public Class CtOPCTextIOn
     Private Sub SyncWrite(ByRef DataValue As Object, ByRef errorstr As String)
         Dim ItemCountS As Integer
         Dim ItemServerErrors As Array
-        Dim Success As Boolean
+        Dim ValueRefused As Boolean
         Dim TransactionID As Integer
         Dim ItemClientHandles(MAXALARMS) As Integer
         Dim ItemServerArray(1) As Object
@@ -369,16 +369,16 @@ Public Class CtOPCTextIOn
 
             Else
                 MsgBox("Edit value is not a number, reenter", MsgBoxStyle.OkOnly, "Edit Error")
-                Success = True
+                ValueRefused = True
             End If
 
-            If Success = False Then
+            If ValueRefused = False Then
                 Call Group.SyncWrite(ItemCountS, ItemClientHandles, ItemServerArray, ItemServerErrors)
             End If
             ' errorstr is "" only when the server reports no error for item 1. A refused value sends
             ' nothing and leaves no server errors to read. Exceptions are swallowed, leaving
             ' errorstr as the caller passed it.
-            If (Success = True OrElse ItemServerErrors(1) <> 0) Then
+            If (ValueRefused = True OrElse ItemServerErrors(1) <> 0) Then
                 errorstr = "error"
             Else
                 errorstr = ""
@@ -393,7 +393,7 @@ Public Class CtOPCTextIOn
     Private Sub AsyncWrite()
         Dim ItemCountS As Integer
         Dim TransactionID As Integer
-        Dim Success As Boolean
+        Dim ValueRefused As Boolean
         Dim wvaluepd As Double
         Dim ItemClientHandles(MAXALARMS) As Integer
         Dim ItemServerArray(1) As Object
@@ -418,7 +418,7 @@ Public Class CtOPCTextIOn
 
                 Else
                     MsgBox("Edit value is not a number, reenter", MsgBoxStyle.OkOnly, "Edit Error")
-                    Success = True
+                    ValueRefused = True
                 End If
 
                 ' The range check uses the entered text, before the inverse scaling, so
@@ -426,22 +426,22 @@ Public Class CtOPCTextIOn
                 ' entry is compared as a Single, like the limits, so a limit such as 0.1 accepts 0.1.
                 If CSng(WriteIOValue) > m_MaxRangeHigh Then
                     MsgBox("Edit value is higher than MaxRangeHigh property, reenter", MsgBoxStyle.OkOnly, "Edit Error")
-                    Success = True
+                    ValueRefused = True
                 End If
 
                 If CSng(WriteIOValue) < m_MinRangeLow Then
                     MsgBox("Edit value is lower than MinRangeLow property, reenter", MsgBoxStyle.OkOnly, "Edit Error")
-                    Success = True
+                    ValueRefused = True
                 End If
 
             Else
                 ' With StringsAllowed the typed text is written as is, with no scaling, offset or
                 ' range check.
-                Success = False
+                ValueRefused = False
                 ItemServerArray(ItemCountS) = WriteIOValue
             End If
 
-            If Success = False Then
+            If ValueRefused = False Then
                 ' Unchanged text is not written. OldValue is taken when the text box is clicked
                 ' and is updated only after a write.
                 If OldValue <> WriteIOValue Then
@@ -1348,7 +1348,7 @@ AddGroup_Error:
         Dim CancelID As Integer
         Dim ItemServerErrors As Array
         Dim TransactionID As Integer
-        Dim Success As Boolean
+        Dim ValueRefused As Boolean
         Dim ItemClientHandles(MAXALARMS) As Integer
         Dim ItemServerArray(1) As Object
         Try
@@ -1381,14 +1381,14 @@ AddGroup_Error:
 
                 Else
                     MsgBox("Edit value is not a number, reenter", MsgBoxStyle.OkOnly, "Edit Error")
-                    Success = True
+                    ValueRefused = True
                 End If
             Else
-                Success = False
+                ValueRefused = False
                 ItemServerArray(ItemCountS) = DataValue
             End If
 
-            If Success = False Then
+            If ValueRefused = False Then
                 ' The result arrives later through the group's write-complete event. Server errors
                 ' are not reported to the caller here.
                 Call Group.AsyncWrite(ItemCountS, ItemClientHandles, ItemServerArray, ItemServerErrors, TransactionID, CancelID)
