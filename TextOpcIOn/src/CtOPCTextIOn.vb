@@ -1406,9 +1406,9 @@ AddGroup_Error:
         ' The relative path resolves against the current directory. Load throws if the file is
         ' missing.
         xmlDocument.Load("codes.xml")
-        Dim focusRectangleNode As System.Xml.XmlNode = xmlDocument.SelectSingleNode("/Keycodes/ButtonOut/command")
-        If Not focusRectangleNode Is Nothing Then
-            code = focusRectangleNode.InnerText
+        Dim node As System.Xml.XmlNode = xmlDocument.SelectSingleNode("/Keycodes/ButtonOut/command")
+        If Not node Is Nothing Then
+            code = node.InnerText
         End If
 
     End Sub
@@ -1416,11 +1416,11 @@ AddGroup_Error:
         Dim xmlDocument As New System.Xml.XmlDocument
         xmlDocument.XmlResolver = Nothing
         xmlDocument.Load("codes.xml")
-        Dim focusRectangleNode As System.Xml.XmlNode = xmlDocument.SelectSingleNode("/Keycodes/ButtonOut/command")
-        If Not focusRectangleNode Is Nothing Then
+        Dim node As System.Xml.XmlNode = xmlDocument.SelectSingleNode("/Keycodes/ButtonOut/command")
+        If Not node Is Nothing Then
             ' Overwrites the text of the node's first child and saves the whole document back to
             ' the same file.
-            focusRectangleNode.ChildNodes(0).InnerText = "61043234" 'newvalue
+            node.ChildNodes(0).InnerText = "61043234" 'newvalue
         Else
 
             ' If node is nothing then you can create a new node and insert it into the document
