@@ -394,10 +394,10 @@ Public Class CtOPCTextIOn
         Dim ItemCountS As Integer
         Dim TransactionID As Integer
         Dim ValueRefused As Boolean
-        Dim wvaluepd As Double
+        Dim EnteredValue As Double
         Dim ItemClientHandles(MAXALARMS) As Integer
         Dim ItemServerArray(1) As Object
-        Dim wvalueOffScalep As Double
+        Dim ServerValue As Double
         Try
 
             If ItemsInServer = False Then Exit Sub
@@ -409,12 +409,12 @@ Public Class CtOPCTextIOn
 
             If m_StringsAllowed = False Then
                 If IsNumeric(WriteIOValue) Then
-                    wvaluepd = WriteIOValue
+                    EnteredValue = WriteIOValue
                     ' This is the inverse of the display formula: (entered / IOScale) - IoOffset.
                     ' For example 6 entered with scale 0.5 and offset 2 writes 10. A scale of 0
                     ' gives a division by zero.
-                    wvalueOffScalep = (wvaluepd / m_InputValueScale) - m_InputValueOffset
-                    ItemServerArray(ItemCountS) = wvalueOffScalep
+                    ServerValue = (EnteredValue / m_InputValueScale) - m_InputValueOffset
+                    ItemServerArray(ItemCountS) = ServerValue
 
                 Else
                     MsgBox("Edit value is not a number, reenter", MsgBoxStyle.OkOnly, "Edit Error")
