@@ -32,7 +32,6 @@ Public Class PropItemEditor
 		End If
 
 		Dim dstate As OPCButtonIOn = CType(context.Instance, OPCButtonIOn)
-		Dim NDispName As String = ""
 		Dim CurVal As String = ""
 		Dim LoadDlg As New AddItem3
 

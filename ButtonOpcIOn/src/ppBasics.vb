@@ -423,8 +423,6 @@ Friend Class ppBasics
     ''' </summary>
     Private Sub Browser(ByRef bNodeName As String)
         Dim ItemIDN As Long = AnOPCServerBrowser.Organization
-        Dim LocalFilter As String = AnOPCServerBrowser.Filter
-        Dim NewNodeNames(2) As String
         Dim X As Integer
         Dim Count As Integer
         Dim ItemID As String

@@ -90,7 +90,6 @@ Friend Class ppBasics3
         Dim lorg As Long
         Dim lFilter As String
 
-        Dim Nodes(2) As String
 
         lorg = AnOPCServerBrowser.Organization
         lFilter = AnOPCServerBrowser.Filter
