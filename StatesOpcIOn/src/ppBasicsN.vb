@@ -296,7 +296,6 @@ Friend Class ppBasicsN
 
 		Dim Counter As Integer
 		Dim CounterS As Integer
-		Dim ArrTagNames(2) As String
 		Dim Count2 As Integer
 		Dim Count As Integer
 		Dim SpecFilter As String
