@@ -225,10 +225,6 @@ Public Class CtOPCTextIOn
     End Sub
     Private Sub VirtualMouseDown()
 
-        ' Keys puts Shift, Ctrl and Alt at &H10000, &H20000 and &H40000. Dividing by &H10000 gives
-        ' 1, 2 and 4, so Ctrl+Shift gives 3.
-        Dim KeyCode As Short = (System.Windows.Forms.Control.ModifierKeys \ &H10000)
-
     End Sub
     Private Sub Command1_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
 

@@ -25,7 +25,6 @@ Public Class PropItemEditor
 
         ' Display the UI and get the selection.
         Dim m_StateSelector As CtOPCTextIOn = DirectCast(context.Instance, CtOPCTextIOn)
-        Dim sItemId As String = ""
         Dim sTagName As String = ""
 
         Dim frm As New AddItem3()

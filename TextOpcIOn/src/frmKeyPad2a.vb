@@ -53,7 +53,6 @@ Public Class frmKeyPad2a
 
             Exit Sub
         End If
-        Dim Gotvalue As Boolean = True
         ' Reached only for an in-range value; the text is converted to Double under Option Strict
         ' Off.
         keypadvalue = txtValue.Text

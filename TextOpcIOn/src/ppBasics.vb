@@ -278,7 +278,6 @@ Friend Class ppBasics
         Dim i As Integer
         Dim CurrentBranch As String
         Dim ItemCount As Integer
-        Dim TagNamesArray(2) As String
         Dim CurrentLeaf As String
         Dim intLeafCount As Integer
         Dim TagName As String
