@@ -15,14 +15,14 @@ Class SelectedEditor
         If service Is Nothing Then
             Return value
         End If
-        Dim uc As New ConnectDlg()
+        Dim dlg As New ConnectDlg()
 
-        uc.fServerName = CStr(value)
+        dlg.fServerName = CStr(value)
         ' The dialog result is not checked. Whatever fServerName holds after the dialog closes is
         ' returned.
-        uc.ShowDialog()
-        value = uc.fServerName
-        uc.Dispose()
+        dlg.ShowDialog()
+        value = dlg.fServerName
+        dlg.Dispose()
         context.OnComponentChanged()
 
         Return value
