@@ -11,7 +11,7 @@ Friend Class ppBasics
     Private m_StateSelector As CtOPCTextIOn
 
     Dim dlgSelectColor As New ColorDialog
-    Dim dlgSelectColor2 As ConnectDlg
+    Dim dlgSelectServer As ConnectDlg
     Dim dlgSelectItem3 As AddItem3
     Dim dlgppBasics2 As System.Windows.Forms.Form
     Dim AnOPCServerBrowser As OPCAutomation.OPCBrowser
@@ -128,7 +128,7 @@ Friend Class ppBasics
         Me.PerformLayout()
 
         ' These dialogs are created once and reused each time their buttons are clicked.
-        dlgSelectColor2 = New ConnectDlg
+        dlgSelectServer = New ConnectDlg
         dlgSelectItem3 = New AddItem3
 
         ' These values overwrite the Name and Text set in the layout block above.
@@ -180,8 +180,8 @@ Friend Class ppBasics
         Dim lclServer As String
         ' On cancel, the component's stored server is put back, and it is still written to the
         ' settings and marked dirty.
-        If dlgSelectColor2.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            lclServer = dlgSelectColor2.fServerName
+        If dlgSelectServer.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            lclServer = dlgSelectServer.fServerName
 
         Else
             lclServer = m_StateSelector.OPCServer
