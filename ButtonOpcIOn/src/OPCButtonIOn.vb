@@ -91,8 +91,8 @@ Partial Public Class OPCButtonIOn
     Private m_ToggleOFFCaption As String = m_def_ToggleOFFCaption
     Private m_Enabled As Boolean
     Private m_OutAddress As String
-    Private m_OutValuePressed As String = CStr(1)
-    Private m_OutValueReleased As String = CStr(1)
+    Private m_OutValuePressed As String = "1"
+    Private m_OutValueReleased As String = "1"
     Private m_BackStyle As Short
     Private m_BorderStyle As Short
     Private m_Caption2 As Object
@@ -605,7 +605,7 @@ ErrHandler:
             ReDim RequestedDataType(1)
             AddCount = 0
 
-            If CStr(m_OutAddress) <> "" Then
+            If m_OutAddress <> "" Then
                 TempArr(1) = m_OutAddress
                 BlankArr(1) = ""
                 ' Requested type 0 lets the server return values in its own canonical type.
@@ -947,7 +947,7 @@ ErrHandler:
         AsyncTokenClient(1) = 1958
 
         ' Item(1) is the first item in the group, which here is the single output tag.
-        AsyncTokenServer(1) = CInt(Group.OPCItems.Item(1).ServerHandle)
+        AsyncTokenServer(1) = Group.OPCItems.Item(1).ServerHandle
         If Not writeerror Then
             OPC_TagItemOut.Write(DataValue)
         End If
@@ -991,7 +991,7 @@ ErrHandler:
         AsyncTransactionID = 1
         AsyncTokenClient(1) = 1958
 
-        AsyncTokenServer(1) = CInt(Group.OPCItems.Item(1).ServerHandle)
+        AsyncTokenServer(1) = Group.OPCItems.Item(1).ServerHandle
         ' Non-numeric input is rejected with a message and nothing is written.
         If IsNumeric(DataValue) Then
             NewValue(1) = DataValue
