@@ -1241,7 +1241,7 @@ AddGroup_Error:
             ' ShowLeafs and the recursive call replace the browser's current list, so branches are
             ' listed again before Item(i) is read.
             AnOPCServerBrowser.ShowBranches()
-            branchName = AnOPCServerBrowser.Item(CShort(i))
+            branchName = AnOPCServerBrowser.Item(i)
             tagNam = AnOPCServerBrowser.Item(i)
 
             ' Each MoveDown is paired with the MoveUp below, so the loop resumes at the same level
