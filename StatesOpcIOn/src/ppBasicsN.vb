@@ -201,11 +201,11 @@ Friend Class ppBasicsN
 					OpenFileDialog1.Multiselect = False
 					OpenFileDialog1.RestoreDirectory = True
 					OpenFileDialog1.Title = "Select a Image File"
-					Dim dlgA As DialogResult = OpenFileDialog1.ShowDialog()
-					If dlgA = DialogResult.OK Then
-						Dim str1 As String = OpenFileDialog1.FileName
+					Dim dlgResult As DialogResult = OpenFileDialog1.ShowDialog()
+					If dlgResult = DialogResult.OK Then
+						Dim ImagePath As String = OpenFileDialog1.FileName
 						' The cell takes a copy, so the file is not held open.
-						Using Source As New Bitmap(str1)
+						Using Source As New Bitmap(ImagePath)
 							dgvStates.Rows(rw).Cells("imagedg").Value = New Bitmap(Source)
 						End Using
 					End If
