@@ -58,7 +58,7 @@ Public Class frmKeyPad2
 
         End If
     End Sub
-    Private Sub frmKeyPad_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Activated
+    Private Sub frmKeyPad2_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Activated
     End Sub
     ''' <summary>
     ''' Puts KeyChar at the caret and replaces any selection. For example, with text "12", caret at
@@ -151,7 +151,7 @@ Public Class frmKeyPad2
     ''' The caller must set Field, txtpValue, pInputMin and pInputMax before the form loads, because
     ''' they are copied to the labels only here.
     ''' </summary>
-    Private Sub frmKeyPad_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmKeyPad2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' Reset here so a form shown again does not keep an earlier cancel.
         InputCanceled = False

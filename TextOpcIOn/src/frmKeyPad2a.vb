@@ -61,7 +61,7 @@ Public Class frmKeyPad2a
         Me.Close()
     End Sub
 
-    Private Sub frmKeyPad_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Activated
+    Private Sub frmKeyPad2a_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Activated
     End Sub
 
     Private Sub frmKeyPadr(ByVal KeyChar As String)
@@ -139,7 +139,7 @@ Public Class frmKeyPad2a
 
     End Sub
 
-    Private Sub frmKeyPad_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmKeyPad2a_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         InputCanceled = False
         txtValue.SelectionStart = Len(txtValue.Text)
         txtValue.SelectionLength = Len(txtValue.Text)
